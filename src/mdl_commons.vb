@@ -180,7 +180,7 @@ Module mdl_commons
         frm_softphone.lbl_message.Text = txt
 
     End Sub
-    Public Sub add_debug_log(ByRef txt As String, level As Integer)
+    Public Sub add_debug_log(ByRef txt As String, Optional level As Integer = 4)
 
         If frm_softphone.show_log_form = True Then
 

@@ -1,0 +1,34 @@
+Public Class frm_autentica_usuario
+
+    ' Reached from the tray "Configurações" item when My.Settings.require_cbx_admin is set.
+    ' autentica_usuario returns the webservice's raw answer; "1" is taken as success.
+    Private Sub cmd_ok_Click(sender As Object, e As EventArgs) Handles cmd_ok.Click
+        If txt_login.Text = "" Then
+            txt_login.BackColor = Color.Gainsboro
+            txt_login.Focus()
+            Return
+        End If
+        txt_login.BackColor = Color.White
+
+        If txt_senha.Text = "" Then
+            txt_senha.BackColor = Color.Gainsboro
+            txt_senha.Focus()
+            Return
+        End If
+        txt_senha.BackColor = Color.White
+
+        Dim retorno As String = autentica_usuario(txt_login.Text, txt_senha.Text)
+
+        If retorno.Trim = "1" Then
+            frm_basic_settings.Show()
+            Me.Close()
+        Else
+            MsgBox("Falha na autenticação", MsgBoxStyle.Exclamation)
+        End If
+    End Sub
+
+    Private Sub cmd_cancelar_Click(sender As Object, e As EventArgs) Handles cmd_cancelar.Click
+        Me.Close()
+    End Sub
+
+End Class

@@ -1,0 +1,3 @@
+Public Class frm_contatos
+
+End Class

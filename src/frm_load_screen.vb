@@ -1,0 +1,3 @@
+Public Class frm_load_screen
+
+End Class

@@ -1,0 +1,3 @@
+Public Class frm_msg_cbx
+
+End Class
