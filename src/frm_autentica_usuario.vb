@@ -1,7 +1,11 @@
+Imports Newtonsoft.Json
+Imports Newtonsoft.Json.Linq
+
 Public Class frm_autentica_usuario
 
     ' Reached from the tray "Configurações" item when My.Settings.require_cbx_admin is set.
-    ' autentica_usuario returns the webservice's raw answer; "1" is taken as success.
+    ' autentica_usuario returns the webservice's raw answer: {"status":"200"} for an administrator,
+    ' read as sf_checa_permissoes_ramal reads PermissoesRamal.
     Private Sub cmd_ok_Click(sender As Object, e As EventArgs) Handles cmd_ok.Click
         If txt_login.Text = "" Then
             txt_login.BackColor = Color.Gainsboro
@@ -19,7 +23,15 @@ Public Class frm_autentica_usuario
 
         Dim retorno As String = autentica_usuario(txt_login.Text, txt_senha.Text)
 
-        If retorno.Trim = "1" Then
+        Dim status As String = ""
+        Try
+            Dim o As JObject = JsonConvert.DeserializeObject(Of Object)(retorno)
+            status = o.SelectToken("status").ToString
+        Catch ex As Exception
+            writeExeption(ex.Message)
+        End Try
+
+        If status = "200" Then
             frm_basic_settings.Show()
             Me.Close()
         Else

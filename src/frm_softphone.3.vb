@@ -669,6 +669,7 @@ Partial Public Class frm_softphone
         End If
 
         _CallSessions(referCallIndex).setSessionId(sessionId)
+        Me.Invoke(New MethodInvoker(Sub() get_session_headers(sipMessage.ToString(), "invite", sessionId)))
 
         _CallSessions(referCallIndex).wn_set_sessionAudioCodec(audioCodecNames)
         _CallSessions(referCallIndex).wn_set_sessionVideoCodec(videoCodecNames)

@@ -15,6 +15,7 @@ Namespace PortSIP
     Public Class PortSIPLib
 
         Private Const AllowedMethods As String = "INVITE, ACK, CANCEL, BYE, REFER, NOTIFY, OPTIONS, INFO, MESSAGE"
+        Private Const CallbackGraceMs As Integer = 100
 
         ''' <summary>A request (or a 2xx to an INVITE) retransmitted until answered, then given up.</summary>
         Private Class Pending
@@ -39,7 +40,7 @@ Namespace PortSIP
         Private ReadOnly _lock As New Object()
         Private _socket As UdpClient
         Private _receiver As Thread
-        Private _queue As BlockingCollection(Of Action)
+        Private _queue As BlockingCollection(Of KeyValuePair(Of DateTime, Action))
         Private _ticker As System.Threading.Timer
         Private _bindAny As Boolean = True
         Private _localIP As String = "127.0.0.1"
@@ -105,7 +106,7 @@ Namespace PortSIP
                 Dim bindAddress As IPAddress = Nothing
                 If Not IPAddress.TryParse(If(localIP, ""), bindAddress) Then bindAddress = IPAddress.Any
                 Try
-                    _socket = New UdpClient(New IPEndPoint(bindAddress, localSIPPort))
+                    _socket = BindUdp(New IPEndPoint(bindAddress, localSIPPort))
                 Catch ex As SocketException
                     _socket = Nothing
                     Return -1
@@ -120,7 +121,7 @@ Namespace PortSIP
                 _localPort = CType(_socket.Client.LocalEndPoint, IPEndPoint).Port
                 If Not String.IsNullOrEmpty(sipAgent) Then _userAgent = sipAgent
 
-                Dim queue As New BlockingCollection(Of Action)()
+                Dim queue As New BlockingCollection(Of KeyValuePair(Of DateTime, Action))()
                 _queue = queue
                 Dim dispatcher As New Thread(Sub() Dispatch(queue)) With {.IsBackground = True, .Name = "SIP callbacks"}
                 dispatcher.Start()
@@ -359,7 +360,11 @@ Namespace PortSIP
         Public Function [call](callee As String, sendSdp As Boolean, videoCall As Boolean) As Integer
             SyncLock _lock
                 If _socket Is Nothing OrElse _serverEP Is Nothing OrElse String.IsNullOrEmpty(callee) OrElse _audioCodecs.Count = 0 Then Return -1
-                Return StartCall(TargetUri(callee), sendSdp, videoCall).Id
+                Dim c = StartCall(TargetUri(callee), sendSdp, videoCall)
+                ' The program stores the returned id after this returns; on loopback the first
+                ' responses can come sooner, so the call's callbacks wait a moment.
+                c.NotBefore = DateTime.UtcNow.AddMilliseconds(CallbackGraceMs)
+                Return c.Id
             End SyncLock
         End Function
 
@@ -394,7 +399,7 @@ Namespace PortSIP
             RemoveCall(c)
             If c.Cancelled Then Return
             Dim id = c.Id
-            Raise(Sub() _events.onInviteFailure(0, 0, id, "Request Timeout", 408, New StringBuilder()))
+            Raise(c, Sub() _events.onInviteFailure(0, 0, id, "Request Timeout", 408, New StringBuilder()))
         End Sub
 
         ''' <summary>Answers a ringing incoming call with 200 OK; 0, or -1 when there is no such call.</summary>
@@ -668,7 +673,7 @@ Namespace PortSIP
             If msg Is Nothing Then Return
             SyncLock _lock
                 If _socket Is Nothing Then Return
-                Dim c = FindCall(msg.CallId)
+                Dim c = FindCall(msg)
                 If c Is Nothing AndAlso msg.IsRequest AndAlso msg.Method = "INVITE" AndAlso msg.ToTag Is Nothing Then
                     _lastSessionId += 1
                     c = New SipCall(_lastSessionId, False) With {.CallId = msg.CallId}
@@ -906,16 +911,16 @@ Namespace PortSIP
             If code < 200 Then
                 If c.State <> SipCallState.Calling OrElse c.Cancelled Then Return
                 If code = 100 Then
-                    Raise(Sub() _events.onInviteTrying(0, 0, id))
+                    Raise(c, Sub() _events.onInviteTrying(0, 0, id))
                 ElseIf code = 183 Then
                     Dim sdp = SdpInfo.Parse(msg.Body)
                     If sdp IsNot Nothing AndAlso c.SdpInOffer Then c.RemoteSdp = sdp
                     Dim audio = If(sdp Is Nothing, Nothing, sdp.Audio), video = If(sdp Is Nothing, Nothing, sdp.Video)
-                    Raise(Sub() _events.onInviteSessionProgress(0, 0, id, If(audio Is Nothing, "", audio.CodecNames()), If(video Is Nothing, "", video.CodecNames()),
+                    Raise(c, Sub() _events.onInviteSessionProgress(0, 0, id, If(audio Is Nothing, "", audio.CodecNames()), If(video Is Nothing, "", video.CodecNames()),
                               sdp IsNot Nothing, audio IsNot Nothing AndAlso audio.IsActive, video IsNot Nothing AndAlso video.IsActive, New StringBuilder(text)))
                     NotifyReferrer(c, code, reason)
                 Else
-                    Raise(Sub() _events.onInviteRinging(0, 0, id, reason, code, New StringBuilder(text)))
+                    Raise(c, Sub() _events.onInviteRinging(0, 0, id, reason, code, New StringBuilder(text)))
                     NotifyReferrer(c, code, reason)
                 End If
                 Return
@@ -950,9 +955,9 @@ Namespace PortSIP
                 Dim audio = If(c.RemoteSdp Is Nothing, Nothing, c.RemoteSdp.Audio), video = If(c.RemoteSdp Is Nothing, Nothing, c.RemoteSdp.Video)
                 Dim hasVideo = video IsNot Nothing AndAlso video.IsActive
                 Dim local = c.LocalParty, remote = c.RemoteParty
-                Raise(Sub() _events.onInviteAnswered(0, 0, id, SipMessage.DisplayNameOf(local), SipMessage.UriOf(local), SipMessage.DisplayNameOf(remote), SipMessage.UriOf(remote),
+                Raise(c, Sub() _events.onInviteAnswered(0, 0, id, SipMessage.DisplayNameOf(local), SipMessage.UriOf(local), SipMessage.DisplayNameOf(remote), SipMessage.UriOf(remote),
                           If(audio Is Nothing, "", audio.CodecNames()), If(hasVideo, video.CodecNames(), ""), audio IsNot Nothing AndAlso audio.IsActive, hasVideo, New StringBuilder(text)))
-                Raise(Sub() _events.onInviteConnected(0, 0, id))
+                Raise(c, Sub() _events.onInviteConnected(0, 0, id))
                 NotifyReferrer(c, code, reason)
                 Return
             End If
@@ -977,13 +982,13 @@ Namespace PortSIP
                 If target <> "" AndAlso c.Redirects < 5 Then
                     c.Redirects += 1
                     c.AuthTried = False
-                    Raise(Sub() _events.onInviteBeginingForward(0, 0, target))
+                    Raise(c, Sub() _events.onInviteBeginingForward(0, 0, target))
                     SendInvite(c, target, Nothing, Nothing)
                     Return
                 End If
             End If
             RemoveCall(c)
-            Raise(Sub() _events.onInviteFailure(0, 0, id, reason, code, New StringBuilder(text)))
+            Raise(c, Sub() _events.onInviteFailure(0, 0, id, reason, code, New StringBuilder(text)))
             NotifyReferrer(c, code, reason)
         End Sub
 
@@ -1017,12 +1022,14 @@ Namespace PortSIP
 #End Region
 
 #Region "helpers"
-        ''' <summary>Runs the callbacks in order on the stand-in's own thread.</summary>
-        Private Sub Dispatch(queue As BlockingCollection(Of Action))
-            For Each callback In queue.GetConsumingEnumerable()
+        ''' <summary>Runs the callbacks in order on the stand-in's own thread, none before its due time.</summary>
+        Private Sub Dispatch(queue As BlockingCollection(Of KeyValuePair(Of DateTime, Action)))
+            For Each item In queue.GetConsumingEnumerable()
+                Dim wait = (item.Key - DateTime.UtcNow).TotalMilliseconds
+                If wait > 0 Then Thread.Sleep(CInt(wait))
                 If queue IsNot _queue Then Exit For
                 Try
-                    callback()
+                    item.Value.Invoke()
                 Catch ex As Exception
                     ' an exception in the program's callback must not stop later callbacks
                 End Try
@@ -1030,10 +1037,15 @@ Namespace PortSIP
         End Sub
 
         Private Sub Raise(callback As Action)
+            Raise(Nothing, callback)
+        End Sub
+
+        ''' <summary>Queues a callback; those of an outgoing call wait for the call's NotBefore time.</summary>
+        Private Sub Raise(c As SipCall, callback As Action)
             Dim queue = _queue
             If queue Is Nothing OrElse _events Is Nothing Then Return
             Try
-                queue.Add(callback)
+                queue.Add(New KeyValuePair(Of DateTime, Action)(If(c Is Nothing, DateTime.MinValue, c.NotBefore), callback))
             Catch ex As InvalidOperationException
             End Try
         End Sub
@@ -1087,7 +1099,8 @@ Namespace PortSIP
             Dim resp = SipMessage.ResponseTo(req, code, Nothing, toTag)
             AddResponseHeaders(resp, False)
             If code = 200 AndAlso req.Method = "OPTIONS" Then resp.AddHeader("Allow", AllowedMethods)
-            SendText(resp.ToString(), remote, -1)
+            Dim c = FindCall(req)
+            SendText(resp.ToString(), remote, If(c Is Nothing, -1, c.Id))
         End Sub
 
         Private Sub AddResponseHeaders(resp As SipMessage, withContact As Boolean)
@@ -1142,8 +1155,11 @@ Namespace PortSIP
             Return c
         End Function
 
-        Private Function FindCall(callId As String) As SipCall
-            Return _calls.Values.FirstOrDefault(Function(c) c.CallId = callId)
+        ''' <summary>The call a message belongs to: same Call-ID, and our tag in From for a response but not
+        ''' for a request (a request with our From tag is one of ours that looped back, e.g. calling oneself).</summary>
+        Private Function FindCall(msg As SipMessage) As SipCall
+            Dim fromTag = msg.FromTag
+            Return _calls.Values.FirstOrDefault(Function(c) c.CallId = msg.CallId AndAlso (fromTag = c.LocalTag) <> msg.IsRequest)
         End Function
 
         Private Sub RemoveCall(c As SipCall)
@@ -1210,6 +1226,20 @@ Namespace PortSIP
             If t.StartsWith("sip:", StringComparison.OrdinalIgnoreCase) OrElse t.StartsWith("sips:", StringComparison.OrdinalIgnoreCase) Then Return t
             If t.Contains("@") Then Return "sip:" & t
             Return "sip:" & t & "@" & _domain
+        End Function
+
+        ''' <summary>A UDP socket bound to the port, refused when another program has it (Mono's
+        ''' UdpClient would share the port through SO_REUSEADDR).</summary>
+        Private Shared Function BindUdp(endPoint As IPEndPoint) As UdpClient
+            Dim client As New UdpClient(endPoint.AddressFamily)
+            Try
+                client.Client.SetSocketOption(SocketOptionLevel.Socket, SocketOptionName.ReuseAddress, False)
+                client.Client.Bind(endPoint)
+            Catch
+                client.Close()
+                Throw
+            End Try
+            Return client
         End Function
 
         Private Shared Function ResolveHost(host As String) As IPAddress

@@ -48,6 +48,8 @@ Namespace PortSIP
         Public ReferCSeq As Integer
         ''' <summary>For a call made by acceptRefer: the session whose REFER asked for it (0 = none).</summary>
         Public ReferredBySession As Integer
+        ''' <summary>Callbacks of this call are not delivered before this time (see PortSIPLib.call).</summary>
+        Public NotBefore As DateTime = DateTime.MinValue
         Public RemoteSdp As SdpInfo
         Public SdpVersion As Integer
         Public ReadOnly SdpSessionId As Long = DateTime.UtcNow.Ticks Mod 1000000000L

@@ -31,7 +31,12 @@ Namespace PortSIP
 #Region "parse and build"
         ''' <summary>Parses a datagram; Nothing when it is not a SIP message.</summary>
         Public Shared Function Parse(text As String) As SipMessage
-            Dim headEnd = text.IndexOf(vbCrLf & vbCrLf, StringComparison.Ordinal)
+            Dim separator = vbCrLf & vbCrLf
+            Dim headEnd = text.IndexOf(separator, StringComparison.Ordinal)
+            If headEnd < 0 Then
+                separator = vbLf & vbLf            ' bare LF line ends
+                headEnd = text.IndexOf(separator, StringComparison.Ordinal)
+            End If
             Dim head = If(headEnd >= 0, text.Substring(0, headEnd), text)
             Dim lines = head.Replace(vbCrLf, vbLf).Split(ChrW(10))
             If lines.Length = 0 Then Return Nothing
@@ -69,7 +74,7 @@ Namespace PortSIP
                     msg.Headers.Add(New KeyValuePair(Of String, String)(name, value))
                 End If
             Next
-            If headEnd >= 0 Then msg.Body = text.Substring(headEnd + 4)
+            If headEnd >= 0 Then msg.Body = text.Substring(headEnd + separator.Length)
             Return msg
         End Function
 

@@ -47,7 +47,10 @@ Public Class PbxServer
         _address = address
         _port = port
         _accounts = accounts
-        _socket = New UdpClient(New IPEndPoint(IPAddress.Parse(address), port))
+        _socket = New UdpClient(AddressFamily.InterNetwork)
+        ' Mono's UdpClient would let a second program share the port (SO_REUSEADDR): refuse that.
+        _socket.Client.SetSocketOption(SocketOptionLevel.Socket, SocketOptionName.ReuseAddress, False)
+        _socket.Client.Bind(New IPEndPoint(IPAddress.Parse(address), port))
         Try
             _socket.Client.IOControl(-1744830452, New Byte() {0, 0, 0, 0}, Nothing)   ' no UDP "reset" on Windows
         Catch ex As Exception
@@ -187,7 +190,10 @@ Public Class PbxServer
                 Return
             End If
             Dim initialInvite = msg.Method = "INVITE" AndAlso msg.ToTag Is Nothing
-            If initialInvite AndAlso Not Authenticated(msg, remote, "Proxy-Authorization", SipMessage.UserOf(SipMessage.UriOf(msg.Header("From")))) Then Return
+            If initialInvite Then
+                If Not Authenticated(msg, remote, "Proxy-Authorization", SipMessage.UserOf(SipMessage.UriOf(msg.Header("From")))) Then Return
+                msg.RemoveAll("Proxy-Authorization")    ' our own realm's credentials go no further
+            End If
             Dim contact As String = Nothing
             Dim refusal = 0
             If Not _accounts.ContainsKey(ext) Then

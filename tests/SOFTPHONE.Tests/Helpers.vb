@@ -23,6 +23,8 @@ Module Helpers
     ''' </summary>
     Public Sub FreshProfile()
         For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
+            Dim phone = TryCast(f, frm_softphone)
+            If phone IsNot Nothing Then phone.deRegisterFromServer()
             f.Dispose()
         Next
         ' Each setting is put back by hand: Mono's Reset and Reload leave strings empty.
@@ -52,6 +54,32 @@ Module Helpers
         Loop While Now < limit
         Return False
     End Function
+
+    ''' <summary>
+    ''' frm_softphone opened on a fresh profile with the account saved, once registered.
+    ''' </summary>
+    Public Function StartSoftphone(extension As String, Optional password As String = "1234") As frm_softphone
+        FreshProfile()
+        SaveAccount(extension, password)
+        Dim phone = Forms.frm_softphone
+        phone.Show()
+        Assert.That(WaitFor(Function() phone.lbl_message.Text = "Ramal " & extension & " registrado"), Iz.True, phone.lbl_message.Text)
+        Return phone
+    End Function
+
+    ''' <summary>
+    ''' A click on a control as the user's mouse gives it (PictureBoxes have no PerformClick).
+    ''' </summary>
+    Public Sub ClickOn(c As Control)
+        GetType(Control).GetMethod("OnClick", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(c, {EventArgs.Empty})
+    End Sub
+
+    ''' <summary>
+    ''' A key typed on the form.
+    ''' </summary>
+    Public Sub TypeKey(f As Form, key As Char)
+        GetType(Control).GetMethod("OnKeyPress", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(f, {New KeyPressEventArgs(key)})
+    End Sub
 
     ''' <summary>
     ''' The form that the program's start would open first.
