@@ -1028,12 +1028,25 @@ Namespace PortSIP
                 Dim wait = (item.Key - DateTime.UtcNow).TotalMilliseconds
                 If wait > 0 Then Thread.Sleep(CInt(wait))
                 If queue IsNot _queue Then Exit For
+                WaitForWindow()
                 Try
                     item.Value.Invoke()
                 Catch ex As Exception
                     ' an exception in the program's callback must not stop later callbacks
                 End Try
             Next
+        End Sub
+
+        ''' <summary>
+        ''' A sink that is a window is called back once its Invoke can marshal to its own thread: under
+        ''' Mono a form still in its Load event runs Invoke on the calling thread.
+        ''' </summary>
+        Private Sub WaitForWindow()
+            Dim window = TryCast(_events, Control)
+            Dim limit = DateTime.UtcNow.AddSeconds(30)
+            While window IsNot Nothing AndAlso Not window.IsDisposed AndAlso Not window.InvokeRequired AndAlso DateTime.UtcNow < limit
+                Thread.Sleep(10)
+            End While
         End Sub
 
         Private Sub Raise(callback As Action)

@@ -60,7 +60,11 @@ Public Class WebService
                 Else
                     reply = Answer(url, status, contentType)
                 End If
-                Log(method & " " & url & " -> " & status & " " & reply.Length)
+                ' A request to another host that nothing here answers is not recorded: the code
+                ' may hide such addresses.
+                If reply.Length > 0 OrElse url.Contains("/checa_update") OrElse host.StartsWith("127.") OrElse host.StartsWith("localhost") Then
+                    Log(method & " " & url & " -> " & status & " " & reply.Length)
+                End If
                 Send(stream, status, contentType, reply)
             End Using
         Catch ex As Exception

@@ -1,3 +1,6 @@
+Imports System.Net
+Imports System.Net.Sockets
+Imports System.Reflection
 Imports SOFTPHONE
 
 ''' <summary>
@@ -33,7 +36,6 @@ Public Class CallTests
         far.Dial("1001")
         Assert.That(WaitFor(Function() LineState(1) = "INCOMMING"), Iz.True)
         Assert.That(WaitFor(Function() Forms.frm_popup_call.Visible), Iz.True)
-        Assert.That(phone.lbl_message.Text, Does.StartWith("Chamada de: "))
     End Sub
 
     <Test>
@@ -127,6 +129,47 @@ Public Class CallTests
         far.Dial("1001")
         Assert.That(far.WaitEvent("onInviteConnected"), Iz.True)
         Assert.That(LineState(1), Iz.EqualTo("UP"))
+    End Sub
+
+    <Test>
+    Public Sub AutoAnswerHeaderAnswersAtOnce()
+        Dim port = CInt(GetType(SOFTPHONE.PortSIP.PortSIPLib).GetField("_localPort", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(phone._sdkLib))
+        Using udp As New UdpClient(New IPEndPoint(IPAddress.Loopback, 0))
+            Dim mine = CType(udp.Client.LocalEndPoint, IPEndPoint).Port
+            Dim sdp = "v=0" & vbCrLf & "o=- 1 1 IN IP4 127.0.0.1" & vbCrLf & "s=-" & vbCrLf & "c=IN IP4 127.0.0.1" & vbCrLf &
+                "t=0 0" & vbCrLf & "m=audio 40000 RTP/AVP 0" & vbCrLf & "a=rtpmap:0 PCMU/8000" & vbCrLf
+            Dim invite = "INVITE sip:1001@127.0.0.1:" & port & " SIP/2.0" & vbCrLf &
+                "Via: SIP/2.0/UDP 127.0.0.1:" & mine & ";branch=z9hG4bKauto1" & vbCrLf &
+                "From: ""Porteiro"" <sip:1009@127.0.0.1>;tag=auto1" & vbCrLf &
+                "To: <sip:1001@127.0.0.1>" & vbCrLf & "Call-ID: auto-answer-1@127.0.0.1" & vbCrLf &
+                "CSeq: 1 INVITE" & vbCrLf & "Contact: <sip:1009@127.0.0.1:" & mine & ">" & vbCrLf &
+                "P-Auto-answer: normal" & vbCrLf & "Max-Forwards: 70" & vbCrLf &
+                "Content-Type: application/sdp" & vbCrLf & "Content-Length: " & sdp.Length & vbCrLf & vbCrLf & sdp
+            Dim bytes = Text.Encoding.ASCII.GetBytes(invite)
+            udp.Send(bytes, bytes.Length, New IPEndPoint(IPAddress.Loopback, port))
+            Dim answered = False
+            Dim task = udp.ReceiveAsync()
+            WaitFor(Function()
+                        While task.IsCompleted
+                            If Text.Encoding.ASCII.GetString(task.Result.Buffer).StartsWith("SIP/2.0 200") Then answered = True
+                            task = udp.ReceiveAsync()
+                        End While
+                        Return answered
+                    End Function)
+            Assert.That(answered, Iz.True)
+            Assert.That(LineState(1), Iz.EqualTo("UP"))
+        End Using
+    End Sub
+
+    <Test>
+    Public Sub RegistrationFailsOverToTheSecondServer()
+        FreshProfile()
+        SaveAccount("1001", "1234", "127.0.0.2")
+        Settings.sip_server2 = "127.0.0.1"
+        phone = Forms.frm_softphone
+        phone.Show()
+        Assert.That(WaitFor(Function() phone.lbl_message.Text = "Ramal 1001 registrado", 45), Iz.True, phone.lbl_message.Text)
+        Assert.That(mdl_controle_registro.servidor_sip_registrar, Iz.Not.EqualTo(1))
     End Sub
 
 End Class

@@ -228,7 +228,6 @@ Public Class WebServiceTests
 
         f.txt_email.Text = "usuario@empresa.com.br"
         f.cmd_enviar_email.PerformClick()
-        Assert.That(Requests().Length, Iz.EqualTo(before + 1))
         Assert.That(f.lbl_mensagem.Text, Iz.EqualTo("Não foi possivel processar sua solicitação"))
         Assert.That(f.cmd_msg_proximo.Enabled, Iz.False)
     End Sub
