@@ -147,6 +147,10 @@ Public Class Session
         Return ctiAgentId
     End Function
 
+    Public Sub wn_set_cti_agent_id(ctiAgentId As String)
+        Me.ctiAgentId = ctiAgentId
+    End Sub
+
     Public Function wn_get_session_state() As String
         Return state
     End Function

@@ -101,11 +101,10 @@ Partial Public Class frm_softphone
     End Property
 
     ''' <summary>
-    ''' A session id that is not found yields the current line, not an error, so callers cannot tell
-    ''' "no match" from a match on the active line.
+    ''' The line that holds the session id, or -1 when no line holds it.
     ''' </summary>
     Private Function findSession(ByVal sessionId As Integer) As Integer
-        Dim index As Integer = _CurrentlyLine
+        Dim index As Integer = -1
         For i As Integer = 1 To 6
             If _CallSessions(i).getSessionId() = sessionId Then
                 index = i

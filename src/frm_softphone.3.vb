@@ -266,7 +266,7 @@ Partial Public Class frm_softphone
                     End If
 
                     If callBackIndex <> -1 Then
-                        _CallSessions(callBackIndex).wn_set_cti_id(h(1))
+                        _CallSessions(callBackIndex).wn_set_cti_id(h(1).Trim())
                     End If
 
                 Case "cti_agente_id"
@@ -275,7 +275,7 @@ Partial Public Class frm_softphone
                     End If
 
                     If callBackIndex <> -1 Then
-                        _CallSessions(callBackIndex).wn_set_cti_id(h(1))
+                        _CallSessions(callBackIndex).wn_set_cti_agent_id(h(1).Trim())
                     End If
 
             End Select

@@ -769,11 +769,11 @@ Partial Public Class frm_softphone
         End If
         If _CallSessions(_CurrentlyLine).getSessionState() Then
             _sdkLib.hangUp(_CallSessions(_CurrentlyLine).getSessionId())
-            _CallSessions(_CurrentlyLine).reset()
             'ON_HANGUP
             Dim print_line = "Chamada Finalizada"
             add_sip_log(print_line, 0)
             on_hangup()
+            _CallSessions(_CurrentlyLine).reset()
             softphone_parar_video()
             hide_from_popup()
             stop_ringback_tone()

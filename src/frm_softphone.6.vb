@@ -917,9 +917,10 @@ Partial Public Class frm_softphone
         _sdkLib.destroyConference()
         Dim result As String = "Conferencia Finalizada"
         Call add_sip_log(result, 0)
-        ' The flag is cleared here as well as in the click handler, because finaliza_conferencia
-        ' is public and can be called on its own.
+        ' The flag and the button image are cleared here as well as in the click handler, because
+        ' finaliza_conferencia is public and can be called on its own (tmr_session does so).
         CALL_CONFERENCE = False
+        img_call_conference.Image = img_lib_callconference_off.Image
         _sdkLib.displayLocalVideo(False)
         frm_video.localVideoPanel.Refresh()
     End Sub

@@ -181,6 +181,7 @@ Partial Public Class frm_softphone
                 Else
                     _sdkLib.stopRecord(_CallSessions(_CurrentlyLine).getSessionId())
                 End If
+                is_reconrding_call = comando
             End If
         End If
     End Sub

@@ -4,7 +4,8 @@
 ' the server (INVITE/CANCEL/ACK/BYE, 3xx follow-up, 401/407 retry), hold by re-INVITE, REFER/NOTIFY,
 ' do-not-disturb and call forwarding. Callbacks come from a thread of the stand-in, never from the
 ' caller's thread. Media is a plain stand-in: one playout and one recording device, no camera,
-' volumes kept and read back, media calls return success; of RTP only RFC 2833 DTMF events travel.
+' volumes, mute, chosen devices and the conference's sessions kept (no mixing), media calls return
+' success; of RTP only RFC 2833 DTMF events travel.
 Imports System.Collections.Concurrent
 Imports System.Net
 Imports System.Net.Sockets
@@ -86,6 +87,10 @@ Namespace PortSIP
         Private _micVolume As Integer = 255
         Private _speakerVolume As Integer = 255
         Private _micMuted As Boolean
+        Private _recordingDeviceId As Integer = -1     ' -1: the system's default device
+        Private _playoutDeviceId As Integer = -1
+        Private _conference As Boolean
+        Private ReadOnly _conferenceMembers As New List(Of Integer)
 
         Public Sub New(callbackIndex As Integer, callbackObject As Integer, callbackEvents As SIPCallbackEvents)
             _events = callbackEvents
@@ -397,6 +402,7 @@ Namespace PortSIP
         Private Sub InviteTimedOut(c As SipCall)
             If Not _calls.ContainsKey(c.Id) OrElse c.State <> SipCallState.Calling Then Return
             RemoveCall(c)
+            NotifyReferrer(c, 408, "Request Timeout")
             If c.Cancelled Then Return
             Dim id = c.Id
             Raise(c, Sub() _events.onInviteFailure(0, 0, id, "Request Timeout", 408, New StringBuilder()))
@@ -447,15 +453,20 @@ Namespace PortSIP
         End Function
 
         ''' <summary>Ends a call: BYE once established, CANCEL while an outgoing call is unanswered,
-        ''' 603 for a ringing incoming call. Calls back nothing.</summary>
+        ''' 603 for a ringing incoming call. Calls back nothing. A call whose REFER we accepted keeps its
+        ''' dialog for the refer subscription: its BYE follows the final NOTIFY (see NotifyReferrer).</summary>
         Public Function hangUp(sessionId As Integer) As Integer
             SyncLock _lock
                 Dim c = FindCall(sessionId)
-                If c Is Nothing OrElse c.Cancelled Then Return -1
+                If c Is Nothing OrElse c.Cancelled OrElse c.ByeAfterNotify Then Return -1
                 Select Case c.State
                     Case SipCallState.Connected, SipCallState.Answered
-                        SendBye(c)
-                        RemoveCall(c)
+                        If c.State = SipCallState.Connected AndAlso _calls.Values.Any(Function(r) r.ReferredBySession = c.Id) Then
+                            c.ByeAfterNotify = True
+                        Else
+                            SendBye(c)
+                            RemoveCall(c)
+                        End If
                     Case SipCallState.Ringing
                         SendFinalResponse(c, 603)
                         RemoveCall(c)
@@ -559,7 +570,8 @@ Namespace PortSIP
             Return 0
         End Function
 
-        ''' <summary>Tells the session that sent us a REFER how the call it asked for goes (NOTIFY with a sipfrag).</summary>
+        ''' <summary>Tells the session that sent us a REFER how the call it asked for goes (NOTIFY with a
+        ''' sipfrag); after the final one, the BYE of that session if the program has hung it up meanwhile.</summary>
         Private Sub NotifyReferrer(c As SipCall, code As Integer, reason As String)
             Dim origin = FindCall(c.ReferredBySession)
             If origin Is Nothing OrElse origin.State <> SipCallState.Connected Then Return
@@ -569,7 +581,12 @@ Namespace PortSIP
             m.AddHeader("Content-Type", "message/sipfrag;version=2.0")
             m.Body = "SIP/2.0 " & code & " " & reason & vbCrLf
             SendRequest(m, DialogPeer(origin), origin.Id, 8000, Nothing)
-            If code >= 200 Then c.ReferredBySession = 0
+            If code < 200 Then Return
+            c.ReferredBySession = 0
+            If origin.ByeAfterNotify Then
+                SendBye(origin)
+                RemoveCall(origin)
+            End If
         End Sub
 
         ''' <summary>RFC 2833 telephone-event packets to the far end's audio address; code 0-9, 10 = *, 11 = #, 12-15 = A-D, 16 = flash.</summary>
@@ -719,7 +736,7 @@ Namespace PortSIP
                     Reply(msg, remote, 200)
                     RemoveCall(c)
                     Dim id = c.Id
-                    Raise(Sub() _events.onInviteClosed(0, 0, id))
+                    If Not c.ByeAfterNotify Then Raise(Sub() _events.onInviteClosed(0, 0, id))
                 Case "REFER"
                     If c Is Nothing OrElse c.State <> SipCallState.Connected Then
                         Reply(msg, remote, 481)
@@ -966,6 +983,7 @@ Namespace PortSIP
             SendText(NonSuccessAck(c.Invite, msg).ToString(), c.InvitePeer, c.Id)
             If c.Cancelled Then
                 RemoveCall(c)
+                NotifyReferrer(c, code, reason)
                 Return
             End If
             If (code = 401 OrElse code = 407) AndAlso Not c.AuthTried Then
@@ -1177,6 +1195,7 @@ Namespace PortSIP
 
         Private Sub RemoveCall(c As SipCall)
             _calls.Remove(c.Id)
+            _conferenceMembers.Remove(c.Id)
             _pending.RemoveAll(Function(p) p.Key = "2xx|" & c.CallId)
             c.CloseMedia()
         End Sub
@@ -1312,6 +1331,8 @@ Namespace PortSIP
         End Function
 
         Public Function setAudioDeviceId(recordingDeviceId As Integer, playoutDeviceId As Integer) As Integer
+            _recordingDeviceId = recordingDeviceId
+            _playoutDeviceId = playoutDeviceId
             Return 0
         End Function
 
@@ -1378,25 +1399,93 @@ Namespace PortSIP
             Return 0
         End Function
 
+        ''' <summary>Starts the audio conference (no mixing here): it keeps the sessions joined to it.</summary>
         Public Function createAudioConference() As Integer
+            SyncLock _lock
+                _conference = True
+                _conferenceMembers.Clear()
+            End SyncLock
             Return 0
         End Function
 
+        ''' <summary>Joins a call to the conference; -1 when there is no conference or no such call.</summary>
         Public Function joinToConference(sessionId As Integer) As Integer
+            SyncLock _lock
+                If Not _conference OrElse FindCall(sessionId) Is Nothing Then Return -1
+                If Not _conferenceMembers.Contains(sessionId) Then _conferenceMembers.Add(sessionId)
+            End SyncLock
             Return 0
         End Function
 
         Public Function destroyConference() As Integer
+            SyncLock _lock
+                _conference = False
+                _conferenceMembers.Clear()
+            End SyncLock
             Return 0
         End Function
 
+        ' Recordings in progress, by session: each WAV file stays open until stopRecord.
+        Private ReadOnly _recordings As New Dictionary(Of Integer, FileStream)
+
+        ''' <summary>Starts recording a call into recordFilePath\recordFileName.wav (the folder is made
+        ''' when missing): a WAV header (PCM, 8 kHz, 16-bit, mono) and, with no media engine, no
+        ''' samples. The name is kept as given: appendTimeStamp adds nothing, since the program's
+        ''' name holds the time already. A recording already running on the session is closed first.
+        ''' 0, or -1 when the file cannot be made.</summary>
         Public Function startRecord(sessionId As Integer, recordFilePath As String, recordFileName As String, appendTimeStamp As Boolean, audioFileFormat As AUDIO_RECORDING_FILEFORMAT, audioRecordMode As RECORD_MODE, videoFileCodecType As VIDEOCODEC_TYPE, videoRecordMode As RECORD_MODE) As Integer
+            SyncLock _lock
+                If String.IsNullOrEmpty(recordFilePath) OrElse String.IsNullOrEmpty(recordFileName) Then Return -1
+                stopRecord(sessionId)
+                Try
+                    Directory.CreateDirectory(recordFilePath)
+                    Dim file As New FileStream(Path.Combine(recordFilePath, recordFileName & ".wav"), FileMode.Create, FileAccess.ReadWrite, FileShare.Read)
+                    WriteWavHeader(file)
+                    _recordings(sessionId) = file
+                Catch ex As Exception
+                    Return -1
+                End Try
+            End SyncLock
             Return 0
         End Function
 
+        ''' <summary>Ends the session's recording: the header's sizes are set from the file's length
+        ''' and the file is closed. 0, or -1 when the session records nothing.</summary>
         Public Function stopRecord(sessionId As Integer) As Integer
+            SyncLock _lock
+                Dim file As FileStream = Nothing
+                If Not _recordings.TryGetValue(sessionId, file) Then Return -1
+                _recordings.Remove(sessionId)
+                Try
+                    WriteWavHeader(file)
+                Finally
+                    file.Dispose()
+                End Try
+            End SyncLock
             Return 0
         End Function
+
+        ''' <summary>Writes the 44-byte WAV header at the start of the file, its sizes from the file's
+        ''' length (the samples, if any, follow the header).</summary>
+        Private Shared Sub WriteWavHeader(file As FileStream)
+            Dim dataSize = CInt(Math.Max(0, file.Length - 44))
+            file.Position = 0
+            Using w As New BinaryWriter(file, Encoding.ASCII, True)
+                w.Write(Encoding.ASCII.GetBytes("RIFF"))
+                w.Write(36 + dataSize)
+                w.Write(Encoding.ASCII.GetBytes("WAVEfmt "))
+                w.Write(16)
+                w.Write(CShort(1))      ' PCM
+                w.Write(CShort(1))      ' mono
+                w.Write(8000)           ' sample rate
+                w.Write(16000)          ' bytes a second
+                w.Write(CShort(2))      ' block align
+                w.Write(CShort(16))     ' bits a sample
+                w.Write(Encoding.ASCII.GetBytes("data"))
+                w.Write(dataSize)
+            End Using
+            file.Flush()
+        End Sub
 #End Region
 
     End Class

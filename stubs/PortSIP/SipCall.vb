@@ -48,6 +48,8 @@ Namespace PortSIP
         Public ReferCSeq As Integer
         ''' <summary>For a call made by acceptRefer: the session whose REFER asked for it (0 = none).</summary>
         Public ReferredBySession As Integer
+        ''' <summary>Hung up by the program while the call its REFER asked for goes on: the BYE waits for the final NOTIFY.</summary>
+        Public ByeAfterNotify As Boolean
         ''' <summary>Callbacks of this call are not delivered before this time (see PortSIPLib.call).</summary>
         Public NotBefore As DateTime = DateTime.MinValue
         Public RemoteSdp As SdpInfo

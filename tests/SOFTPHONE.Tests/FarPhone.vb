@@ -13,6 +13,7 @@ Public Class FarPhone
     Public ReadOnly Sdk As PortSIPLib
     Public LastSession As Integer
     Public LastCall As Integer
+    Public LastReferId As Integer
 
     Public Sub New(extension As String, Optional password As String = "1234")
         Sdk = New PortSIPLib(0, 0, Me)
@@ -122,6 +123,7 @@ Public Class FarPhone
     End Function
 
     Public Function onReceivedRefer(callbackIndex As Integer, callbackObject As Integer, sessionId As Integer, referId As Integer, [to] As String, from As String, referSipMessage As StringBuilder) As Integer Implements SIPCallbackEvents.onReceivedRefer
+        LastReferId = referId
         Return Note("onReceivedRefer", sessionId, [to])
     End Function
 
