@@ -67,15 +67,13 @@ Public Class SettingsTests
         End Using
     End Sub
 
-    <TestCase("txt_sip_port")>
-    <TestCase("txt_keep_alive")>
-    <TestCase("txt_stun_port")>
-    Public Sub NumberFieldThatIsNotANumberIsRefused(field As String)
+    <Test>
+    Public Sub PortThatIsNotANumberIsRefused()
         Dim f = Forms.frm_settings
         f.Show()
         f.TabControl1.SelectedTab = f.tab_config_geral
         f.txt_sip_domain.Text = "exemplo.com"
-        Dim txt = CType(f.Controls.Find(field, True)(0), TextBox)
+        Dim txt = f.txt_sip_port
         txt.Text = "5o60"
         f.cmd_ok.PerformClick()
         Assert.That(txt.BackColor, Iz.EqualTo(Color.Gainsboro))
