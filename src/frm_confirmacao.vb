@@ -50,6 +50,8 @@ Public Class frm_confirmacao
     Private Sub cmd_minimizar_Click(sender As Object, e As EventArgs) Handles cmd_minimizar.Click
         mnuSoftphone.Visible = True
         Call frm_softphone.Hide()
+        ' Mono keeps a window hidden during this modal dialog disabled when it is shown again.
+        frm_softphone.Enabled = True
         frm_softphone.tmr_session.Enabled = False
         Me.Hide()
     End Sub

@@ -52,6 +52,7 @@ Partial Public Class frm_softphone
         add_call_history("PERDIDA", full_caller_id, caller_name)
 
         _CallSessions(_CurrentlyLine).reset()
+        hide_from_popup()
         pnl_chamar.BringToFront()
         img_key_pad.BringToFront()
         Dim msg = "Chamada rejeitada"

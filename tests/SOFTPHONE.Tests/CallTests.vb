@@ -112,6 +112,7 @@ Public Class CallTests
         Assert.That(far.Events.Any(Function(e) e.StartsWith("onInviteFailure") AndAlso e.EndsWith(" 486")), Iz.True)
         Assert.That(Settings.call_history_1, Does.StartWith("PERDIDA#"))
         Assert.That(LineState(1), Iz.EqualTo("IDLE"))
+        Assert.That(Forms.frm_popup_call.Visible, Iz.False)
     End Sub
 
     <Test>
