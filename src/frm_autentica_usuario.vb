@@ -7,19 +7,8 @@ Public Class frm_autentica_usuario
     ' autentica_usuario returns the webservice's raw answer: {"status":"200"} for an administrator,
     ' read as sf_checa_permissoes_ramal reads PermissoesRamal.
     Private Sub cmd_ok_Click(sender As Object, e As EventArgs) Handles cmd_ok.Click
-        If txt_login.Text = "" Then
-            txt_login.BackColor = Color.Gainsboro
-            txt_login.Focus()
-            Return
-        End If
-        txt_login.BackColor = Color.White
-
-        If txt_senha.Text = "" Then
-            txt_senha.BackColor = Color.Gainsboro
-            txt_senha.Focus()
-            Return
-        End If
-        txt_senha.BackColor = Color.White
+        If campo_vazio(txt_login) Then Return
+        If campo_vazio(txt_senha) Then Return
 
         Dim retorno As String = autentica_usuario(txt_login.Text, txt_senha.Text)
 

@@ -47,6 +47,14 @@ Public Class frm_basic_settings
     ''' while the device lists keep their order.
     ''' </summary>
     Sub update_audio_devices()
+        preenche_dispositivos_audio(cbx_audio_mic, cbx_audio_speaker, cbx_audio_ring)
+    End Sub
+
+    ''' <summary>
+    ''' Fills the three lists with frm_softphone's devices and selects the saved speaker and
+    ''' microphone; frm_settings fills its lists the same way.
+    ''' </summary>
+    Friend Shared Sub preenche_dispositivos_audio(cbx_audio_mic As ComboBox, cbx_audio_speaker As ComboBox, cbx_audio_ring As ComboBox)
         cbx_audio_mic.Items.Clear()
         cbx_audio_speaker.Items.Clear()
         cbx_audio_ring.Items.Clear()

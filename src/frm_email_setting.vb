@@ -7,12 +7,7 @@ Public Class frm_email_setting
     ' email_setup_sf writes lbl_mensagem and, when the e-mail is accepted, brings pnl_codigo to the
     ' front and enables cmd_msg_proximo.
     Private Sub cmd_enviar_email_Click(sender As Object, e As EventArgs) Handles cmd_enviar_email.Click
-        If txt_email.Text = "" Then
-            txt_email.BackColor = Color.Gainsboro
-            txt_email.Focus()
-            Return
-        End If
-        txt_email.BackColor = Color.White
+        If campo_vazio(txt_email) Then Return
 
         email_setup_sf(txt_email.Text)
     End Sub
@@ -24,12 +19,7 @@ Public Class frm_email_setting
     ' email_setup_sf_code writes lbl_mensagem_final; on success it saves the account, opens
     ' frm_softphone and hides this window.
     Private Sub cmd_enviar_codigo_Click(sender As Object, e As EventArgs) Handles cmd_enviar_codigo.Click
-        If txt_codigo.Text = "" Then
-            txt_codigo.BackColor = Color.Gainsboro
-            txt_codigo.Focus()
-            Return
-        End If
-        txt_codigo.BackColor = Color.White
+        If campo_vazio(txt_codigo) Then Return
 
         email_setup_sf_code(txt_email.Text, txt_codigo.Text)
         pnl_final.BringToFront()

@@ -29,10 +29,6 @@ Public Class frm_mediaplayer
         cmd_tocar.Enabled = True
     End Sub
 
-    Public Function tocando() As Boolean
-        Return saida IsNot Nothing AndAlso saida.PlaybackState = PlaybackState.Playing
-    End Function
-
     Private Sub cmd_tocar_Click(sender As Object, e As EventArgs) Handles cmd_tocar.Click
         parar()
         Try

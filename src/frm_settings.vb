@@ -6,37 +6,9 @@ Public Class frm_settings
         If Me.Visible Then load_settings()
     End Sub
 
-    ' Same filling as frm_basic_settings.update_audio_devices; frm_softphone calls it whenever the
-    ' device lists change.
+    ' frm_softphone calls it whenever the device lists change.
     Public Sub update_audio_devices()
-        cbx_audio_mic.Items.Clear()
-        cbx_audio_speaker.Items.Clear()
-        cbx_audio_ring.Items.Clear()
-
-        For Each device As String In frm_softphone.list_mic_devices
-            cbx_audio_mic.Items.Add(device)
-        Next
-
-        For Each device As String In frm_softphone.list_speaker_devices
-            cbx_audio_speaker.Items.Add(device)
-        Next
-
-        For Each device As String In frm_softphone.list_ring_device
-            cbx_audio_ring.Items.Add(device)
-        Next
-
-        ' An index outside the list throws and is ignored, leaving no selection.
-        Try
-            cbx_audio_speaker.SelectedIndex = My.Settings.audio_device_speaker
-        Catch ex As Exception
-
-        End Try
-
-        Try
-            cbx_audio_mic.SelectedIndex = My.Settings.audio_device_mic
-        Catch ex As Exception
-
-        End Try
+        frm_basic_settings.preenche_dispositivos_audio(cbx_audio_mic, cbx_audio_speaker, cbx_audio_ring)
 
         Try
             cbx_audio_ring.SelectedIndex = My.Settings.audio_device_ring

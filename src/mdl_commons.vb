@@ -1751,4 +1751,17 @@ ErrorHandler:
         End Try
     End Function
 
+    ''' <summary>
+    ''' An empty field is shaded and focused (True); a filled one gets its white back (False).
+    ''' </summary>
+    Public Function campo_vazio(txt As TextBox) As Boolean
+        If txt.Text = "" Then
+            txt.BackColor = Color.Gainsboro
+            txt.Focus()
+            Return True
+        End If
+        txt.BackColor = Color.White
+        Return False
+    End Function
+
 End Module

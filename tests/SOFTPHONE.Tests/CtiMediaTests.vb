@@ -149,13 +149,18 @@ Public Class CtiMediaTests
         Using w As New NAudio.Wave.WaveFileWriter(wav, New NAudio.Wave.WaveFormat(8000, 16, 1))
             w.Write(New Byte(15999) {}, 0, 16000)
         End Using
+        ' The player's output device, a private field: the form shows no playback state.
+        Dim tocando = Function() As Boolean
+                          Dim saida = CType(GetType(frm_mediaplayer).GetField("saida", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f), NAudio.Wave.WaveOut)
+                          Return saida IsNot Nothing AndAlso saida.PlaybackState = NAudio.Wave.PlaybackState.Playing
+                      End Function
         Try
             f.selecionar_arquivo(wav)
             Assert.That(f.lbl_arquivo.Text, Iz.EqualTo(wav))
             f.cmd_tocar.PerformClick()
-            Assert.That(f.tocando(), Iz.True)
+            Assert.That(tocando(), Iz.True)
             f.cmd_parar.PerformClick()
-            Assert.That(f.tocando(), Iz.False)
+            Assert.That(tocando(), Iz.False)
         Finally
             File.Delete(wav)
         End Try
