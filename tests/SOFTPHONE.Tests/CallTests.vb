@@ -134,20 +134,8 @@ Public Class CallTests
 
     <Test>
     Public Sub AutoAnswerHeaderAnswersAtOnce()
-        Dim port = CInt(GetType(SOFTPHONE.PortSIP.PortSIPLib).GetField("_localPort", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(phone._sdkLib))
         Using udp As New UdpClient(New IPEndPoint(IPAddress.Loopback, 0))
-            Dim mine = CType(udp.Client.LocalEndPoint, IPEndPoint).Port
-            Dim sdp = "v=0" & vbCrLf & "o=- 1 1 IN IP4 127.0.0.1" & vbCrLf & "s=-" & vbCrLf & "c=IN IP4 127.0.0.1" & vbCrLf &
-                "t=0 0" & vbCrLf & "m=audio 40000 RTP/AVP 0" & vbCrLf & "a=rtpmap:0 PCMU/8000" & vbCrLf
-            Dim invite = "INVITE sip:1001@127.0.0.1:" & port & " SIP/2.0" & vbCrLf &
-                "Via: SIP/2.0/UDP 127.0.0.1:" & mine & ";branch=z9hG4bKauto1" & vbCrLf &
-                "From: ""Porteiro"" <sip:1009@127.0.0.1>;tag=auto1" & vbCrLf &
-                "To: <sip:1001@127.0.0.1>" & vbCrLf & "Call-ID: auto-answer-1@127.0.0.1" & vbCrLf &
-                "CSeq: 1 INVITE" & vbCrLf & "Contact: <sip:1009@127.0.0.1:" & mine & ">" & vbCrLf &
-                "P-Auto-answer: normal" & vbCrLf & "Max-Forwards: 70" & vbCrLf &
-                "Content-Type: application/sdp" & vbCrLf & "Content-Length: " & sdp.Length & vbCrLf & vbCrLf & sdp
-            Dim bytes = Text.Encoding.ASCII.GetBytes(invite)
-            udp.Send(bytes, bytes.Length, New IPEndPoint(IPAddress.Loopback, port))
+            SendInvite(phone, udp, "P-Auto-answer: normal" & vbCrLf)
             Dim answered = False
             Dim task = udp.ReceiveAsync()
             WaitFor(Function()

@@ -10,55 +10,22 @@ Imports SOFTPHONE
 <TestFixture>
 Public Class CtiMediaTests
 
-    Private Shared ReadOnly StandInFolder As String = Path.GetFullPath(Path.Combine(TestContext.CurrentContext.TestDirectory, "../../../../stubs/web/bin"))
     Private web As Process
-    Private ready As New Threading.ManualResetEventSlim()
 
     <OneTimeSetUp>
     Public Sub StartWebStandIn()
-        web = Process.Start(New ProcessStartInfo("mono", """" & Path.Combine(StandInFolder, "web.exe") & """ 80") With {.UseShellExecute = False, .RedirectStandardOutput = True})
-        AddHandler web.OutputDataReceived, Sub(s, e) If e.Data IsNot Nothing AndAlso e.Data.StartsWith("web stand-in on") Then ready.Set()
-        web.BeginOutputReadLine()
-        Assert.That(WaitFor(Function() ready.IsSet OrElse web.HasExited) AndAlso ready.IsSet, Iz.True, "the web stand-in did not start on port 80 (is the port taken?)")
+        web = Helpers.StartWebStandIn()
     End Sub
 
     <OneTimeTearDown>
     Public Sub StopWebStandIn()
         FreshProfile()
-        If Not web.HasExited Then web.Kill()
-        web.WaitForExit(5000)
+        Helpers.StopWebStandIn(web)
     End Sub
 
     <TearDown>
     Public Sub TearDown()
         FreshProfile()
-    End Sub
-
-    Private Function Requests() As String()
-        Dim log = Path.Combine(StandInFolder, "requests.log")
-        If Not File.Exists(log) Then Return New String() {}
-        Using r As New StreamReader(New FileStream(log, FileMode.Open, FileAccess.Read, FileShare.ReadWrite))
-            Return r.ReadToEnd().Split({vbLf}, StringSplitOptions.RemoveEmptyEntries)
-        End Using
-    End Function
-
-    ''' <summary>
-    ''' An INVITE from 1009 sent straight to the softphone's SIP port, with the extra headers given.
-    ''' </summary>
-    Private Sub SendInvite(phone As frm_softphone, udp As UdpClient, extraHeaders As String)
-        Dim port = CInt(GetType(SOFTPHONE.PortSIP.PortSIPLib).GetField("_localPort", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(phone._sdkLib))
-        Dim mine = CType(udp.Client.LocalEndPoint, IPEndPoint).Port
-        Dim sdp = "v=0" & vbCrLf & "o=- 1 1 IN IP4 127.0.0.1" & vbCrLf & "s=-" & vbCrLf & "c=IN IP4 127.0.0.1" & vbCrLf &
-            "t=0 0" & vbCrLf & "m=audio 40000 RTP/AVP 0" & vbCrLf & "a=rtpmap:0 PCMU/8000" & vbCrLf
-        Dim invite = "INVITE sip:1001@127.0.0.1:" & port & " SIP/2.0" & vbCrLf &
-            "Via: SIP/2.0/UDP 127.0.0.1:" & mine & ";branch=z9hG4bKcti1" & vbCrLf &
-            "From: ""Porteiro"" <sip:1009@127.0.0.1>;tag=cti1" & vbCrLf &
-            "To: <sip:1001@127.0.0.1>" & vbCrLf & "Call-ID: cti-1@127.0.0.1" & vbCrLf &
-            "CSeq: 1 INVITE" & vbCrLf & "Contact: <sip:1009@127.0.0.1:" & mine & ">" & vbCrLf &
-            extraHeaders & "Max-Forwards: 70" & vbCrLf &
-            "Content-Type: application/sdp" & vbCrLf & "Content-Length: " & sdp.Length & vbCrLf & vbCrLf & sdp
-        Dim bytes = Text.Encoding.ASCII.GetBytes(invite)
-        udp.Send(bytes, bytes.Length, New IPEndPoint(IPAddress.Loopback, port))
     End Sub
 
     <Test>

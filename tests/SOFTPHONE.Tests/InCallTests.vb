@@ -55,26 +55,14 @@ Public Class InCallTests
     End Sub
 
     ''' <summary>
-    ''' frm_transfer is modal: open shows it, and a timer types the number and clicks OK once it is up.
+    ''' frm_transfer is modal: open shows it, and the number is typed and OK clicked once it is up.
     ''' </summary>
     Private Sub NumberDialog(number As String, open As Action)
-        Dim limit = Now.AddSeconds(10)
-        Using timer As New Timer() With {.Interval = 100}
-            AddHandler timer.Tick, Sub()
-                                       Dim dialog = Forms.frm_transfer
-                                       If Now > limit Then
-                                           timer.Stop()
-                                           dialog.Close()
-                                       ElseIf dialog.Visible Then
-                                           timer.Stop()
-                                           dialog.txt_numero.Text = number
-                                           dialog.cmd_ok.PerformClick()
-                                       End If
-                                   End Sub
-            timer.Start()
-            open()
-        End Using
-        Assert.That(Now, Iz.LessThan(limit), "frm_transfer não abriu")
+        Dim dialog = Forms.frm_transfer
+        AnswerDialog(dialog, Sub()
+                                 dialog.txt_numero.Text = number
+                                 dialog.cmd_ok.PerformClick()
+                             End Sub, open)
     End Sub
 
     <Test>

@@ -46,16 +46,7 @@ Public Class StartTests
     <Test>
     Public Sub WindowMinimizedOnCloseTakesClicksWhenReopenedFromTheTray()
         Dim phone = StartSoftphone("1001")
-        Using timer As New Timer() With {.Interval = 100}
-            AddHandler timer.Tick, Sub()
-                                       If Forms.frm_confirmacao.Visible Then
-                                           timer.Stop()
-                                           Forms.frm_confirmacao.cmd_minimizar.PerformClick()
-                                       End If
-                                   End Sub
-            timer.Start()
-            phone.Close()
-        End Using
+        AnswerDialog(Forms.frm_confirmacao, Sub() Forms.frm_confirmacao.cmd_minimizar.PerformClick(), Sub() phone.Close())
         Assert.That(phone.Visible, Iz.False)
         phone.GetType().GetMethod("tray_Click", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(phone, {phone.tray, EventArgs.Empty})
         Assert.That(WaitFor(Function() phone.Visible, 2), Iz.True)

@@ -11,19 +11,13 @@ Imports SOFTPHONE
 <TestFixture>
 Public Class WebServiceTests
 
-    Private Shared ReadOnly StandInFolder As String = Path.GetFullPath(Path.Combine(TestContext.CurrentContext.TestDirectory, "../../../../stubs/web/bin"))
     Private web As Process
-    Private ready As New Threading.ManualResetEventSlim()
     Private oldProxyVariable As String
     Private oldProxy As IWebProxy
 
     <OneTimeSetUp>
     Public Sub StartWebStandIn()
-        Dim exe = Path.Combine(StandInFolder, "web.exe")
-        web = Process.Start(New ProcessStartInfo("mono", """" & exe & """ 80") With {.UseShellExecute = False, .RedirectStandardOutput = True})
-        AddHandler web.OutputDataReceived, Sub(s, e) If e.Data IsNot Nothing AndAlso e.Data.StartsWith("web stand-in on") Then ready.Set()
-        web.BeginOutputReadLine()
-        Assert.That(WaitFor(Function() ready.IsSet OrElse web.HasExited) AndAlso ready.IsSet, Iz.True, "the web stand-in did not start on port 80 (is the port taken?)")
+        web = Helpers.StartWebStandIn()
 
         oldProxyVariable = Environment.GetEnvironmentVariable("http_proxy")
         oldProxy = WebRequest.DefaultWebProxy
@@ -39,25 +33,13 @@ Public Class WebServiceTests
         FreshProfile()
         WebRequest.DefaultWebProxy = oldProxy
         Environment.SetEnvironmentVariable("http_proxy", oldProxyVariable)
-        If Not web.HasExited Then web.Kill()
-        web.WaitForExit(5000)
+        Helpers.StopWebStandIn(web)
     End Sub
 
     <SetUp>
     Public Sub SetUp()
         FreshProfile()
     End Sub
-
-    ''' <summary>
-    ''' The lines the stand-in has logged so far.
-    ''' </summary>
-    Private Function Requests() As String()
-        Dim log = Path.Combine(StandInFolder, "requests.log")
-        If Not File.Exists(log) Then Return New String() {}
-        Using r As New StreamReader(New FileStream(log, FileMode.Open, FileAccess.Read, FileShare.ReadWrite))
-            Return r.ReadToEnd().Split({vbLf}, StringSplitOptions.RemoveEmptyEntries)
-        End Using
-    End Function
 
     ''' <summary>
     ''' Runs the action while a timer closes the message box it opens; returns the box's text, or
