@@ -102,10 +102,18 @@ Public Class frm_basic_settings
         txt_username.Text = My.Settings.sip_auth_name
         txt_sip_server.Text = My.Settings.sip_server
 
-        ' One Try for all three: if the mic index fails, speaker and ring are not set.
+        ' One Try each: an index that is out of range leaves only its own list unset.
         Try
             cbx_audio_mic.SelectedIndex = My.Settings.audio_device_mic
+        Catch ex As Exception
+
+        End Try
+        Try
             cbx_audio_speaker.SelectedIndex = My.Settings.audio_device_speaker
+        Catch ex As Exception
+
+        End Try
+        Try
             cbx_audio_ring.SelectedIndex = My.Settings.audio_device_ring
         Catch ex As Exception
 

@@ -46,7 +46,7 @@ Public Class frm_popup_call
     End Sub
 
     Private Sub img_atender_Click(sender As Object, e As EventArgs)
-        frm_softphone.ComboBoxLines.SelectedIndex = Convert.ToInt32(lbl_selected_line.Text)
+        frm_softphone.ComboBoxLines.SelectedIndex = Convert.ToInt32(lbl_selected_line.Text) - 1
         frm_softphone.softphone_atender(False)
         Me.Hide()
     End Sub

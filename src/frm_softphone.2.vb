@@ -212,7 +212,7 @@ Partial Public Class frm_softphone
         _SIPInited = False
         _SIPLogined = False
         _CurrentlyLine = 1
-        ComboBoxLines.SelectedIndex = 1
+        ComboBoxLines.SelectedIndex = 0
         startup_softphone()
     End Sub
 
@@ -241,7 +241,7 @@ Partial Public Class frm_softphone
             _sdkLib.releaseCallbackHandlers()
             _SIPInited = False
         End If
-        ComboBoxLines.SelectedIndex = 1
+        ComboBoxLines.SelectedIndex = 0
         _CurrentlyLine = 1
     End Sub
 
@@ -322,7 +322,7 @@ Partial Public Class frm_softphone
         trk_speaker2.Minimum = 0
         trk_speaker2.Maximum = 255
         trk_speaker2.Value = volume
-        _sdkLib.setMicVolume(volume)
+        _sdkLib.setSpeakerVolume(volume)
         Dim speakerPercent As Double = (trk_speaker2.Value * 100) / trk_speaker2.Maximum
 
         volume = _sdkLib.getMicVolume()

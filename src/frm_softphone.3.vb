@@ -199,7 +199,7 @@ Partial Public Class frm_softphone
         'SET SELECTED ITEM IN Me.COMBOBOX
         Me._CurrentlyLine = 1
 
-        Me.ComboBoxLines.SelectedIndex = 1
+        Me.ComboBoxLines.SelectedIndex = 0
 
         Call systemTray()
         Call aways_on_top(My.Settings.app_aways_on_top)
@@ -583,10 +583,8 @@ Partial Public Class frm_softphone
 
                 Me._CurrentlyLine = originCallLineNumber
 
-                Me.ComboBoxLines.SelectedIndex = Me._CurrentlyLine - 1
-
-
                 Me.Invoke(New MethodInvoker(Sub()
+                                                Me.ComboBoxLines.SelectedIndex = Me._CurrentlyLine - 1
                                                 Me.lbl_display.Text() = "Linha selecionada: " & Me._CurrentlyLine.ToString()
                                             End Sub))
 

@@ -368,7 +368,7 @@ Partial Public Class frm_softphone
 
         Dim print_line = messageAccount
         print_line = print_line + " has voice message."
-
+        Me.Invoke(New MethodInvoker(Sub() add_sip_log(print_line, 0)))
 
         Return 0
     End Function
@@ -806,13 +806,15 @@ Partial Public Class frm_softphone
         ' linha is zero-based. Setting SelectedIndex runs ComboBoxLines_SelectedIndexChanged,
         ' which holds the old line and moves _CurrentlyLine to linha + 1 unless its guard resets
         ' the selection.
+        Dim linha_anterior As Integer = _CurrentlyLine
         Me.ComboBoxLines.SelectedIndex = linha
         print_line = "Linha: " & (linha + 1).ToString() + " selecionada "
         add_debug_log(print_line, 0)
         Application.DoEvents()
 
-        ' Acts on the line that is current after the change. A SELECTED line goes back to IDLE
-        ' through softphone_limpar, so selecting it twice toggles it.
+        ' Acts on the line that is current after the change. The current SELECTED line goes back to
+        ' IDLE through softphone_limpar, so selecting it twice toggles it; a line that the change
+        ' itself made SELECTED gets the dial tone.
         Select Case CStr(_CallSessions(_CurrentlyLine).wn_get_session_state())
 
             Case "INCOMMING"
@@ -820,7 +822,11 @@ Partial Public Class frm_softphone
                 softphone_atender(False)
             Case "SELECTED"
 
-                softphone_limpar()
+                If _CurrentlyLine = linha_anterior Then
+                    softphone_limpar()
+                ElseIf ton = True Then
+                    start_dial_tone()
+                End If
             Case "IDLE"
 
                 _CallSessions(_CurrentlyLine).wn_set_session_state("SELECTED")
@@ -875,12 +881,15 @@ Partial Public Class frm_softphone
             Application.DoEvents()
             Application.DoEvents()
         Else
-            ' A nonzero result resets the line and logs the text from display_error_message.
+            ' A nonzero result resets the line, logs the text from display_error_message and ends
+            ' here: the popup and the ring go, and the call is not logged as answered.
             _CallSessions(_CurrentlyLine).reset()
 
             Dim message As String = display_error_message(nret)
             add_sip_log(message, 0)
-
+            hide_from_popup()
+            stop_ring_phone()
+            Return
         End If
         Application.DoEvents()
 
@@ -907,7 +916,7 @@ Partial Public Class frm_softphone
 
         'HIDE THE INCOMING CALL POPUP
         hide_from_popup()
-        My.Computer.Audio.Stop()
+        stop_ring_phone()
 
 
         incoming_answer()

@@ -527,8 +527,8 @@ Partial Public Class frm_softphone
                 _sdkLib.unHold(_CallSessions(_CurrentlyLine).getSessionId)
 
             If Result <> 0 Then
-                _CallSessions(_CurrentlyLine).setHoldState(False)
-                _CallSessions(_CurrentlyLine).wn_set_session_state("UP")
+                _CallSessions(_CurrentlyLine).setHoldState(True)
+                _CallSessions(_CurrentlyLine).wn_set_session_state("HOLD")
                 Dim msg As String = "Linha " & _CurrentlyLine.ToString
                 msg = msg + ": Falha ao retornar chamada."
                 add_sip_log(msg, 0)
@@ -561,7 +561,7 @@ Partial Public Class frm_softphone
         frm_change_audio_devices.Top = Screen.PrimaryScreen.WorkingArea.Height - frm_change_audio_devices.Height
         frm_change_audio_devices.Left = Screen.PrimaryScreen.WorkingArea.Width - frm_change_audio_devices.Width
 
-        frm_change_audio_devices.Opacity = 20
+        frm_change_audio_devices.Opacity = 0.2
         ' DoEvents lets queued events, including tmr_session ticks, run during the animation.
         Application.DoEvents()
         frm_change_audio_devices.Show()
@@ -610,7 +610,7 @@ Partial Public Class frm_softphone
             frm_popup_call.Top = Screen.PrimaryScreen.WorkingArea.Height - frm_popup_call.Height
             frm_popup_call.Left = Screen.PrimaryScreen.WorkingArea.Width - frm_popup_call.Width
 
-            frm_popup_call.Opacity = 20
+            frm_popup_call.Opacity = 0.2
             Application.DoEvents()
             frm_popup_call.Show()
             frm_popup_call.Visible = True

@@ -105,7 +105,7 @@ Partial Public Class frm_softphone
                 Call softphone_idle_time_update()
             End If
         Catch ex As Exception
-
+            writeExeption(ex.Message.ToString)
         End Try
 
     End Sub

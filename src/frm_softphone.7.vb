@@ -112,7 +112,7 @@ Partial Public Class frm_softphone
 
         ElseIf (e.Modifiers = Keys.Control) AndAlso (e.KeyCode = Keys.C) Then
             Dim value As String = lbl_display.Text
-            Clipboard.SetText(value)
+            If value <> "" Then Clipboard.SetText(value)
         End If
     End Sub
 

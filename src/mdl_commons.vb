@@ -54,7 +54,7 @@ Module mdl_commons
 
             Dim ts_agora As Long = Math.Round(DateTime.UtcNow.Subtract(New DateTime(1970, 1, 1)).TotalSeconds)
 
-            If My.Settings.ts_update_check < ts_agora - up_ts_diff Then
+            If My.Settings.ts_update_check > ts_agora Then
 
                 Return True
 
@@ -86,7 +86,7 @@ Module mdl_commons
 
     Public Function autentica_usuario(login As String, senha As String) As String
 
-        Dim comando_requisicao As String = "comando=AutenticaUsuario&Login=" & login & "&Senha=" & senha & "&Retorno=1"
+        Dim comando_requisicao As String = "comando=AutenticaUsuario&Login=" & Uri.EscapeDataString(login) & "&Senha=" & Uri.EscapeDataString(senha) & "&Retorno=1"
         Dim retorno_requisicao As String = ""
 
         Dim n_t As Integer = 0
@@ -415,11 +415,14 @@ ErrorHandler:
             Dim resquestC As System.Net.HttpWebRequest
             resquestC = Net.HttpWebRequest.Create(uri)
 
-            If resquestC.GetResponse().ContentLength > 0 Then
-                Dim _streamReader As New System.IO.StreamReader(resquestC.GetResponse().GetResponseStream())
-                _respose = _streamReader.ReadToEnd()
-                _streamReader.Close()
-            End If
+            ' One response, closed at the end; a chunked reply has no length (-1) and is read too.
+            Using resposta As System.Net.WebResponse = resquestC.GetResponse()
+                If resposta.ContentLength <> 0 Then
+                    Dim _streamReader As New System.IO.StreamReader(resposta.GetResponseStream())
+                    _respose = _streamReader.ReadToEnd()
+                    _streamReader.Close()
+                End If
+            End Using
 
             If _respose.Trim() = "" Then _respose = "ERRO_EMPTY"
 
@@ -617,7 +620,7 @@ ErrorHandler:
             Return appDataFolder
 
         Catch ex As Exception
-            writeExeption(ex.Message.ToString)
+            Console.Error.WriteLine(ex.Message.ToString)
             GoTo ErrorHandler
         End Try
 
@@ -653,7 +656,7 @@ ErrorHandler:
             Return True
 
         Catch ex As Exception
-            writeExeption(ex.Message.ToString)
+            Console.Error.WriteLine(ex.Message.ToString)
             GoTo ErrorHandler
         End Try
 
@@ -1549,7 +1552,7 @@ ErrorHandler:
         Try
             If Not System.IO.Directory.Exists(pasta) Then System.IO.Directory.CreateDirectory(pasta)
         Catch ex As Exception
-
+            writeExeption(ex.Message.ToString)
         End Try
     End Sub
 

@@ -49,6 +49,8 @@ Public Class CallTests
 
     <Test>
     Public Sub DialFromKeypadAndEnterIsAnsweredAndTimed()
+        ' Ctrl+C on the empty display copies nothing and throws nothing.
+        GetType(Control).GetMethod("OnKeyDown", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(phone, {New KeyEventArgs(Keys.Control Or Keys.C)})
         ClickOn(phone.btn_key_1)
         ClickOn(phone.btn_key_0)
         ClickOn(phone.btn_key_0)
@@ -83,6 +85,7 @@ Public Class CallTests
         ClickOn(phone.img_atender)
         Assert.That(far.WaitEvent("onInviteConnected"), Iz.True)
         Assert.That(LineState(1), Iz.EqualTo("UP"))
+        Assert.That(phone.SF_IS_RINGING, Iz.False)
         Assert.That(Settings.call_history_1, Does.StartWith("ATENDIDA#"))
         far.Sdk.hangUp(far.LastCall)
         Assert.That(WaitFor(Function() LineState(1) = "IDLE"), Iz.True)
@@ -122,6 +125,18 @@ Public Class CallTests
         Assert.That(WaitFor(Function() LineState(1) = "IDLE"), Iz.True)
         Assert.That(Settings.call_history_1, Does.StartWith("PERDIDA#"))
         Assert.That(WaitFor(Function() Not Forms.frm_popup_call.Visible), Iz.True)
+    End Sub
+
+    <Test>
+    Public Sub CallerGivingUpAsTheAnswerIsClickedIsNotAnswered()
+        IncomingCall()
+        ' The caller's CANCEL reaches the SDK while the window is busy, so the answer comes after it.
+        far.Sdk.hangUp(far.LastCall)
+        Threading.Thread.Sleep(1000)
+        ClickOn(phone.img_atender)
+        Assert.That(Settings.call_history_1, Does.Not.StartWith("ATENDIDA#"))
+        Assert.That(phone.SF_IS_RINGING, Iz.False)
+        Assert.That(Forms.frm_popup_call.Visible, Iz.False)
     End Sub
 
     <Test>

@@ -83,6 +83,7 @@ Public Class InCallTests
         ClickOn(phone.img_linha_2)
         Assert.That(far.WaitEvent("onRemoteHold"), Iz.True)
         Assert.That(LineState(1), Iz.EqualTo("HOLD"))
+        Assert.That(LineState(2), Iz.EqualTo("SELECTED"))
         For Each key In {phone.btn_key_1, phone.btn_key_0, phone.btn_key_0, phone.btn_key_3}
             ClickOn(key)
         Next

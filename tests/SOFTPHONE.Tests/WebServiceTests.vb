@@ -93,6 +93,14 @@ Public Class WebServiceTests
         Assert.That(Requests().Last(), Does.Contain("/webservice/index_sp.php?comando=AutenticaUsuario&Login=admin&Senha=admin123"))
         Assert.That(f.IsDisposed, Iz.True)
         Assert.That(Forms.frm_basic_settings.Visible, Iz.True)
+
+        ' A password with characters that a query string reserves reaches the webservice intact.
+        Forms.frm_basic_settings.Close()
+        f = OpenAuthentication()
+        f.txt_login.Text = "suporte"
+        f.txt_senha.Text = "s&p+#1 5%"
+        Assert.That(CloseMessageBox(Sub() f.cmd_ok.PerformClick()), Iz.Null)
+        Assert.That(Forms.frm_basic_settings.Visible, Iz.True)
     End Sub
 
     <Test>
