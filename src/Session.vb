@@ -102,11 +102,11 @@ Public Class Session
         sessionVideo = state
     End Sub
 
-    Public Function hasEarlyMeida() As Boolean
+    Public Function hasEarlyMedia() As Boolean
         Return earlyMedia
     End Function
 
-    Public Sub setEarlyMeida(state As Boolean)
+    Public Sub setEarlyMedia(state As Boolean)
         earlyMedia = state
     End Sub
 

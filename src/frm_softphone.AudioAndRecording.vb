@@ -152,10 +152,10 @@ Partial Public Class frm_softphone
         ' With recording disabled the flag is cleared and no SDK call is made, so a running
         ' recording is not stopped here.
         If Not My.Settings.record_call Then
-            is_reconrding_call = False
+            is_recording_call = False
         Else
             ' Acts only when the request differs from the flag.
-            If Not comando = is_reconrding_call Then
+            If Not comando = is_recording_call Then
                 If comando Then
                     Dim audio_record_path As String
                     If My.Settings.record_call_path.Trim = "" Then
@@ -181,7 +181,7 @@ Partial Public Class frm_softphone
                 Else
                     _sdkLib.stopRecord(_CallSessions(_CurrentlyLine).getSessionId())
                 End If
-                is_reconrding_call = comando
+                is_recording_call = comando
             End If
         End If
     End Sub

@@ -536,7 +536,7 @@ Partial Public Class frm_softphone
 
     End Sub
 
-    Private Sub img_play_2_Click(sender As Object, e As EventArgs) Handles img_lib_pause_on.Click
+    Private Sub img_lib_pause_on_Click(sender As Object, e As EventArgs) Handles img_lib_pause_on.Click
         Call softphone_espera()
 
     End Sub

@@ -187,7 +187,7 @@ Partial Public Class frm_softphone
 
             Dim _s_comboboxitem As String = "Linha " & i
 
-            seLinetButtonIdle(i)
+            setLineButtonIdle(i)
 
             Me.ComboBoxLines.Items.Add(_s_comboboxitem)
 
@@ -781,7 +781,7 @@ Partial Public Class frm_softphone
             Return 0
         End If
 
-        If (Not _CallSessions(sessionIndex).hasEarlyMeida()) Then
+        If (Not _CallSessions(sessionIndex).hasEarlyMedia()) Then
         End If
 
         Me.Invoke(New MethodInvoker(Sub()
@@ -831,7 +831,7 @@ Partial Public Class frm_softphone
         Me.Invoke(New MethodInvoker(AddressOf stop_ringback_tone))
 
         ' Stored last. onInviteRinging reads this flag for the same session.
-        _CallSessions(sessionIndex).setEarlyMeida(existsEarlyMedia)
+        _CallSessions(sessionIndex).setEarlyMedia(existsEarlyMedia)
 
 
         Return 0

@@ -204,7 +204,7 @@ Partial Public Class frm_softphone
 
             Select Case check_line_state
                 Case "IDLE"
-                    seLinetButtonIdle(ccx)
+                    setLineButtonIdle(ccx)
 
                     If ccx = _CurrentlyLine Then
                         ' Index 0 is kept for img_key_pad, which is brought to front after this. A
@@ -216,7 +216,7 @@ Partial Public Class frm_softphone
 
                     End If
                 Case "SELECTED"
-                    seLinetButtonBusy(ccx)
+                    setLineButtonBusy(ccx)
 
                     If ccx = _CurrentlyLine Then
                         If get_object_layer(pnl_chamar) > 1 Then
@@ -226,12 +226,12 @@ Partial Public Class frm_softphone
                         ' Only the current line may stay SELECTED. Any other SELECTED line drops
                         ' back to IDLE on the next tick.
                         _CallSessions(ccx).wn_set_session_state("IDLE")
-                        seLinetButtonIdle(ccx)
+                        setLineButtonIdle(ccx)
                     End If
                 ' The spelling must match the state string stored in the session exactly, or
                 ' ringing lines fall into Case Else and keep their old light.
                 Case "INCOMMING"
-                    seLinetButtonRinging(ccx)
+                    setLineButtonRinging(ccx)
 
                     If ccx = _CurrentlyLine Then
                         If get_object_layer(pnl_atender) > 1 Then
@@ -239,7 +239,7 @@ Partial Public Class frm_softphone
                         End If
                     End If
                 Case "UP"
-                    seLinetButtonBusy(ccx)
+                    setLineButtonBusy(ccx)
 
                     If ccx = _CurrentlyLine Then
                         If get_object_layer(pnl_desligar) > 1 Then
@@ -247,7 +247,7 @@ Partial Public Class frm_softphone
                         End If
                     End If
                 Case "HOLD"
-                    seLinetButtonHold(ccx)
+                    setLineButtonHold(ccx)
 
                     If ccx = _CurrentlyLine Then
                         If get_object_layer(pnl_despausar) > 1 Then
@@ -321,7 +321,7 @@ Partial Public Class frm_softphone
         End If
     End Sub
 
-    Private Sub seLinetButtonHold(line As Integer)
+    Private Sub setLineButtonHold(line As Integer)
         Select Case line
             Case 1
                 If tmr_blink_way_hold Then
@@ -363,7 +363,7 @@ Partial Public Class frm_softphone
 
     End Sub
 
-    Private Sub seLinetButtonRinging(line As Integer)
+    Private Sub setLineButtonRinging(line As Integer)
         Select Case line
             Case 1
                 If img_line_blink_state_incoming Then
@@ -404,7 +404,7 @@ Partial Public Class frm_softphone
         End Select
     End Sub
 
-    Private Sub seLinetButtonIdle(line As Integer)
+    Private Sub setLineButtonIdle(line As Integer)
         Select Case line
             Case 1
                 img_linha_1.Image = img_lib_linha_1_idle.Image
@@ -421,7 +421,7 @@ Partial Public Class frm_softphone
         End Select
     End Sub
 
-    Private Sub seLinetButtonBusy(line As Integer)
+    Private Sub setLineButtonBusy(line As Integer)
         Select Case line
             Case 1
                 img_linha_1.Image = img_lib_linha_1_busy.Image

@@ -47,7 +47,7 @@ Partial Public Class frm_softphone
     Public total_speaker_devices As Integer = 0
     Public total_mic_devices As Integer = 0
     Public show_change_hardware_form As Boolean = False
-    Public is_reconrding_call As Boolean = False
+    Public is_recording_call As Boolean = False
 
     Public APP_NAME As String = "CytaRa"
     Public APP_SIP_UA As String = "MIVETRO-SF V1.0"

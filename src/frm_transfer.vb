@@ -35,11 +35,11 @@ Public Class frm_transfer
         Me.Close()
     End Sub
 
-    ' Mirror of mod_systray.mncfw_Click, which turns forwarding off: a non-empty APP_CFW is what
+    ' Mirror of mod_systray.mnucfw_Click, which turns forwarding off: a non-empty APP_CFW is what
     ' the tray menu reads as "forwarding on".
     Sub ativar_desvio(numero As String)
         frm_softphone.APP_CFW = numero
-        mnucwf.Image = frm_softphone.img_lib_menu_item_on.Image
+        mnucfw.Image = frm_softphone.img_lib_menu_item_on.Image
         frm_softphone._sdkLib.enableCallForward(False, numero)
 
         frm_softphone.lbl_cfw.Text = ">> " & numero

@@ -119,7 +119,7 @@ Module mdl_commons
             _u = _u & "&uncache=" & uncache
 
             Dim _webClientC As New System.Net.WebClient
-            Dim _resoinseC As String
+            Dim _responseC As String
 
             _webClientC.Encoding = System.Text.Encoding.UTF8
             _webClientC.Headers.Add("user-agent", "Mozilla/4.0 (compatible; MSIE 6.0; Windows NT 5.2; .NET CLR 1.0.3705;)")
@@ -127,11 +127,11 @@ Module mdl_commons
             System.Net.ServicePointManager.Expect100Continue = True
             System.Net.ServicePointManager.SecurityProtocol = System.Net.SecurityProtocolType.Tls12
 
-            _resoinseC = _webClientC.DownloadString(_u)
+            _responseC = _webClientC.DownloadString(_u)
             Dim resheards As String = _webClientC.ResponseHeaders.ToString()
 
-            If Not _resoinseC.Trim() = "" Then
-                Return _resoinseC
+            If Not _responseC.Trim() = "" Then
+                Return _responseC
             Else
                 Return "ERRO_EMPTY"
             End If
@@ -1617,14 +1617,14 @@ ErrorHandler:
 
             Try
                 Dim _webClientC As New System.Net.WebClient
-                Dim _resoinseC As String
+                Dim _responseC As String
 
                 _webClientC.Encoding = System.Text.Encoding.UTF8
                 _webClientC.Headers.Add("user-agent", "Mozilla/4.0 (compatible; MSIE 6.0; Windows NT 5.2; .NET CLR 1.0.3705;)")
                 System.Net.ServicePointManager.Expect100Continue = True
                 System.Net.ServicePointManager.SecurityProtocol = System.Net.SecurityProtocolType.Tls12
 
-                _resoinseC = _webClientC.DownloadString(url)
+                _responseC = _webClientC.DownloadString(url)
             Catch ex As Exception
 
             End Try
@@ -1706,7 +1706,7 @@ ErrorHandler:
             End Try
 
 
-            If follow = "false" Then mnucwf.Enabled = False
+            If follow = "false" Then mnucfw.Enabled = False
             If dnd = "false" Then mnudnd.Enabled = False
             If transfer = "false" Then
                 frm_softphone.img_video_form.Left = frm_softphone.img_transfer.Left
@@ -1732,7 +1732,7 @@ ErrorHandler:
         Try
 
             Dim _webClientC As New System.Net.WebClient
-            Dim _resoinseC As String
+            Dim _responseC As String
 
             _webClientC.Encoding = System.Text.Encoding.UTF8
             _webClientC.Headers.Add("user-agent", "Mozilla/4.0 (compatible; MSIE 6.0; Windows NT 5.2; .NET CLR 1.0.3705;)")
@@ -1740,12 +1740,12 @@ ErrorHandler:
             System.Net.ServicePointManager.Expect100Continue = True
             System.Net.ServicePointManager.SecurityProtocol = System.Net.SecurityProtocolType.Tls12
 
-            _resoinseC = _webClientC.DownloadString(url)
+            _responseC = _webClientC.DownloadString(url)
 
-            If _resoinseC.Trim = "" Then
+            If _responseC.Trim = "" Then
                 Return "false"
             Else
-                Return _resoinseC
+                Return _responseC
             End If
 
         Catch ex As Exception

@@ -8,7 +8,7 @@ Module mod_systray
     Public WithEvents mnu_check_update As ToolStripMenuItem
     Public WithEvents mnudnd As ToolStripMenuItem
     Public WithEvents mnuontop As ToolStripMenuItem
-    Public WithEvents mnucwf As ToolStripMenuItem
+    Public WithEvents mnucfw As ToolStripMenuItem
     Public WithEvents mnuSep1 As ToolStripSeparator
     Public WithEvents mnuSep2 As ToolStripSeparator
     Public WithEvents mnuSep3 As ToolStripSeparator
@@ -37,8 +37,8 @@ Module mod_systray
         mnuontop = New ToolStripMenuItem("Sobrepor")
         mnuontop.Image = frm_softphone.img_lib_menu_item_off.Image
         
-        mnucwf = New ToolStripMenuItem("Desvio")
-        mnucwf.Image = frm_softphone.img_lib_menu_item_off.Image
+        mnucfw = New ToolStripMenuItem("Desvio")
+        mnucfw.Image = frm_softphone.img_lib_menu_item_off.Image
 
         mnuSep1 = New ToolStripSeparator() 'adicionando separador
 
@@ -79,13 +79,13 @@ Module mod_systray
         Else
             If frm_softphone.show_log_form = True Then
                 mnuDebug = New ToolStripMenuItem("Debug")
-                MainMenu.Items.AddRange(New ToolStripItem() {mnudnd, mnuontop, mnucwf, mnuSep1, mnu_check_update, mnuSoftphone, mnuConfig, mnuSep2, mnuDebug, mnu_frm_sobre, mnuExit})
+                MainMenu.Items.AddRange(New ToolStripItem() {mnudnd, mnuontop, mnucfw, mnuSep1, mnu_check_update, mnuSoftphone, mnuConfig, mnuSep2, mnuDebug, mnu_frm_sobre, mnuExit})
             Else
                 ' The media player entry is only offered when the Debug entry is not shown.
                 If My.Settings.habilitar_mediaplayer = True Then
-                    MainMenu.Items.AddRange(New ToolStripItem() {mnudnd, mnuontop, mnucwf, mnuSep1, mnu_media_player, mnuSep3, mnu_check_update, mnuSoftphone, mnuConfig, mnuSep2, mnu_frm_sobre, mnuExit})
+                    MainMenu.Items.AddRange(New ToolStripItem() {mnudnd, mnuontop, mnucfw, mnuSep1, mnu_media_player, mnuSep3, mnu_check_update, mnuSoftphone, mnuConfig, mnuSep2, mnu_frm_sobre, mnuExit})
                 Else
-                    MainMenu.Items.AddRange(New ToolStripItem() {mnudnd, mnuontop, mnucwf, mnuSep1, mnu_check_update, mnuSoftphone, mnuConfig, mnuSep2, mnu_frm_sobre, mnuExit})
+                    MainMenu.Items.AddRange(New ToolStripItem() {mnudnd, mnuontop, mnucfw, mnuSep1, mnu_check_update, mnuSoftphone, mnuConfig, mnuSep2, mnu_frm_sobre, mnuExit})
                 End If
             End If
         End If
@@ -123,7 +123,7 @@ Module mod_systray
         End If
     End Sub
 
-    Private Sub mnu_mediaplayer_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnu_media_player.Click
+    Private Sub mnu_media_player_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnu_media_player.Click
         frm_mediaplayer.Show()
     End Sub
     Private Sub mnu_frm_sobre_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnu_frm_sobre.Click
@@ -197,7 +197,7 @@ Module mod_systray
 
     End Sub
 
-    Private Sub mncfw_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnucwf.Click
+    Private Sub mnucfw_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnucfw.Click
         ' An empty APP_CFW means forwarding is off. A click either opens the transfer dialog in
         ' forwarding mode or turns forwarding off.
         If frm_softphone.APP_CFW = "" Then
@@ -205,8 +205,8 @@ Module mod_systray
             frm_transfer.ShowDialog()
         Else
             frm_softphone.APP_CFW = ""
-            mnucwf.Text = "Desvio"
-            mnucwf.Image = frm_softphone.img_lib_menu_item_off.Image
+            mnucfw.Text = "Desvio"
+            mnucfw.Image = frm_softphone.img_lib_menu_item_off.Image
             frm_softphone._sdkLib.disableCallForward()
 
             frm_softphone.lbl_cfw.Text = ""

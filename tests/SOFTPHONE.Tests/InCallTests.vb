@@ -144,7 +144,7 @@ Public Class InCallTests
     <Test>
     Public Sub ForwardingSendsCallsToTheNumberUntilTurnedOff()
         Dim t = ThirdPhone()
-        NumberDialog("1003", Sub() mod_systray.mnucwf.PerformClick())
+        NumberDialog("1003", Sub() mod_systray.mnucfw.PerformClick())
         Assert.That(Forms.frm_transfer.lbl_acao.Text, Iz.EqualTo("Desvio"))
         Assert.That(phone.APP_CFW, Iz.EqualTo("1003"))
         Assert.That(phone.lbl_cfw.Text, Iz.EqualTo(">> 1003"))
@@ -155,7 +155,7 @@ Public Class InCallTests
         far.Sdk.hangUp(far.LastCall)
         Assert.That(t.WaitEvent("onInviteClosed"), Iz.True)
 
-        mod_systray.mnucwf.PerformClick()
+        mod_systray.mnucfw.PerformClick()
         Assert.That(phone.APP_CFW, Iz.EqualTo(""))
         Assert.That(phone.lbl_cfw.Visible, Iz.False)
         far.Dial("1001")

@@ -122,7 +122,7 @@ Public Class WebServiceTests
         Dim phone = Forms.frm_softphone
         phone.Show()
         Assert.That(mnudnd.Enabled, Iz.False)
-        Assert.That(mnucwf.Enabled, Iz.False)
+        Assert.That(mnucfw.Enabled, Iz.False)
         Assert.That(phone.img_transfer.Visible, Iz.False)
         Assert.That(phone.img_transfer2.Visible, Iz.False)
     End Sub
@@ -136,7 +136,7 @@ Public Class WebServiceTests
         phone.Show()
         Assert.That(Requests().Last(), Does.Contain("comando=PermissoesRamal&data=1001"))
         Assert.That(mnudnd.Enabled, Iz.True)
-        Assert.That(mnucwf.Enabled, Iz.True)
+        Assert.That(mnucfw.Enabled, Iz.True)
         Assert.That(phone.img_transfer.Visible, Iz.True)
         Assert.That(phone.img_transfer2.Visible, Iz.True)
     End Sub
