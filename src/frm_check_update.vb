@@ -37,8 +37,7 @@ Public Class frm_check_update
         Me.TopMost = True
         Me.Show()
         System.Windows.Forms.Application.DoEvents()
-        Dim err As Boolean = check_update()
-        If err = False Then
+        If check_update() = False Then
             Me.Hide()
             frm_sf_update.Show()
         Else
@@ -49,12 +48,12 @@ Public Class frm_check_update
     Private Function check_update()
         Try
             If disable_updates Then Return True
-            Dim pnames As String = "a=" & up_sfn & "&v=" & up_sfv & "&m=" & up_sfs & "&p=" & up_sfp
-            Dim d As String = mdl_commons.http_requestC(up_check_url, pnames)
-            If d <> "ERRO_EMPTY" And d <> "ERRO_EXEPTION" Then
-                Dim dt As String() = d.Split("|"c)
-                up_dw_nv = dt(0)
-                up_dw_url = dt(1)
+            Dim url_comando As String = "a=" & up_sfn & "&v=" & up_sfv & "&m=" & up_sfs & "&p=" & up_sfp
+            Dim resposta As String = mdl_commons.http_requestC(up_check_url, url_comando)
+            If resposta <> "ERRO_EMPTY" And resposta <> "ERRO_EXEPTION" Then
+                Dim campos As String() = resposta.Split("|"c)
+                up_dw_nv = campos(0)
+                up_dw_url = campos(1)
                 Return False
             Else
                 Return True

@@ -147,7 +147,7 @@ Partial Public Class frm_softphone
     Private Sub tmr_form_rezise_Tick(sender As Object, e As EventArgs) Handles tmr_form_rezise.Tick
 
 
-        Dim rezi_time As Integer = 20
+        Dim resize_step As Integer = 20
         Dim diference As Integer
 
         If Me.Height = FRM_SET_HEIGH Then
@@ -163,7 +163,7 @@ Partial Public Class frm_softphone
 
 
 
-            If diference <= rezi_time Then
+            If diference <= resize_step Then
                 Me.Height = FRM_SET_HEIGH
                 tmr_form_rezise.Enabled = False
 
@@ -174,7 +174,7 @@ Partial Public Class frm_softphone
 
                 lbl_from_size.Text = Me.Height.ToString
             Else
-                Me.Height = Me.Height - rezi_time
+                Me.Height = Me.Height - resize_step
             End If
 
         ElseIf Me.Height < FRM_SET_HEIGH Then
@@ -184,7 +184,7 @@ Partial Public Class frm_softphone
 
             diference = FRM_SET_HEIGH - Me.Height
 
-            If diference <= rezi_time Then
+            If diference <= resize_step Then
                 Me.Height = FRM_SET_HEIGH
                 tmr_form_rezise.Enabled = False
                 lbl_from_size.Text = Me.Height.ToString
@@ -193,7 +193,7 @@ Partial Public Class frm_softphone
                 My.Settings.Save()
 
             Else
-                Me.Height = Me.Height + rezi_time
+                Me.Height = Me.Height + resize_step
             End If
 
         End If

@@ -615,12 +615,12 @@ Partial Public Class frm_softphone
 
         'test is is a number
 
-        Dim msg As String = lbl_display.Text
+        Dim digits As String = lbl_display.Text
         ' Only * and # are stripped for the check; the full text including them is what gets
         ' dialled. A display of only * and # leaves an empty string, which IsNumeric rejects.
-        msg = msg.Replace("*", "")
-        msg = msg.Replace("#", "")
-        If Not IsNumeric(msg) Then
+        digits = digits.Replace("*", "")
+        digits = digits.Replace("#", "")
+        If Not IsNumeric(digits) Then
             Me.lbl_display.Text = ""
             Dim sn As String = "Informe o número"
             add_sip_log(sn, 0)
@@ -899,20 +899,20 @@ Partial Public Class frm_softphone
 
         End If
 
-        Dim r_callerinfo = _CallSessions(_CurrentlyLine).wn_get_session()
-        Dim r_caller As String = clean_caller_id(r_callerinfo(1), r_callerinfo(2))
-        Dim t_caller As String
-        ' When the second caller field is not blank, t_caller is built from the first field alone;
-        ' otherwise it equals r_caller.
-        If Not r_callerinfo(2).Trim = "" Then
-            t_caller = clean_caller_id(r_callerinfo(1), "")
+        Dim line_session = _CallSessions(_CurrentlyLine).wn_get_session()
+        Dim caller_name As String = clean_caller_id(line_session(1), line_session(2))
+        Dim caller_number As String
+        ' When the second caller field is not blank, caller_number is built from the first field
+        ' alone; otherwise it equals caller_name.
+        If Not line_session(2).Trim = "" Then
+            caller_number = clean_caller_id(line_session(1), "")
         Else
-            t_caller = r_caller
+            caller_number = caller_name
         End If
 
         'ADD CALL HISTORY
 
-        add_call_history("ATENDIDA", r_caller, t_caller)
+        add_call_history("ATENDIDA", caller_name, caller_number)
 
         'HIDE THE INCOMING CALL POPUP
         hide_from_popup()

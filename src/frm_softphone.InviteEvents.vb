@@ -217,7 +217,7 @@ Partial Public Class frm_softphone
     Public Sub get_session_headers(signal As String, tipo As String, sessionId As Integer)
         atualiza_check_sip_failover()
 
-        Dim callBackIndex As Integer = -1
+        Dim sessionIndex As Integer = -1
 
         ' Splitting on vbCr leaves the vbLf of each CRLF at the start of the next line. The Trim
         ' on h(0) removes it so header names compare exactly.
@@ -225,7 +225,7 @@ Partial Public Class frm_softphone
 
             ' Reset for every header line so a session found for an earlier header is not reused.
             ' For any tipo other than "invite" it stays -1 and the header value is ignored.
-            callBackIndex = -1
+            sessionIndex = -1
 
             ' Split breaks on every colon, so h(1) holds only the text between the first and
             ' second colon. "Call-Info: answer-after=0" gives h(1) " answer-after=0", but a value
@@ -239,21 +239,21 @@ Partial Public Class frm_softphone
                     ' exactly "normal" or "answer-after=0".
                     If h(0) = "P-Auto-answer" And h(1).Trim = "normal" Then
                         If tipo = "invite" Then
-                            callBackIndex = findSession(sessionId)
+                            sessionIndex = findSession(sessionId)
                         End If
 
-                        If callBackIndex <> -1 Then
-                            _CallSessions(callBackIndex).wn_set_auto_answer(True)
+                        If sessionIndex <> -1 Then
+                            _CallSessions(sessionIndex).wn_set_auto_answer(True)
                         End If
                     End If
 
                     If h(0) = "Call-Info" And h(1).Trim = "answer-after=0" Then
                         If tipo = "invite" Then
-                            callBackIndex = findSession(sessionId)
+                            sessionIndex = findSession(sessionId)
                         End If
 
-                        If callBackIndex <> -1 Then
-                            _CallSessions(callBackIndex).wn_set_auto_answer(True)
+                        If sessionIndex <> -1 Then
+                            _CallSessions(sessionIndex).wn_set_auto_answer(True)
                         End If
                     End If
 
@@ -262,20 +262,20 @@ Partial Public Class frm_softphone
 
                 Case "cti_id"
                     If tipo = "invite" Then
-                        callBackIndex = findSession(sessionId)
+                        sessionIndex = findSession(sessionId)
                     End If
 
-                    If callBackIndex <> -1 Then
-                        _CallSessions(callBackIndex).wn_set_cti_id(h(1).Trim())
+                    If sessionIndex <> -1 Then
+                        _CallSessions(sessionIndex).wn_set_cti_id(h(1).Trim())
                     End If
 
                 Case "cti_agente_id"
                     If tipo = "invite" Then
-                        callBackIndex = findSession(sessionId)
+                        sessionIndex = findSession(sessionId)
                     End If
 
-                    If callBackIndex <> -1 Then
-                        _CallSessions(callBackIndex).wn_set_cti_agent_id(h(1).Trim())
+                    If sessionIndex <> -1 Then
+                        _CallSessions(sessionIndex).wn_set_cti_agent_id(h(1).Trim())
                     End If
 
             End Select
@@ -621,8 +621,7 @@ Partial Public Class frm_softphone
 
         If active_channels = 0 Then _CurrentlyLine = 1
 
-        'if incoming comes from referCall
-        Dim referCallIndex As Integer = -1
+        Dim sessionIndex As Integer = -1
 
         For index As Integer = 1 To 6
 
@@ -631,7 +630,7 @@ Partial Public Class frm_softphone
             ' is stored, so a second INVITE arriving meanwhile takes a different line.
             If _CallSessions(index).getSessionState() = False AndAlso _CallSessions(index).getRecvCallState() = False AndAlso _CallSessions(index).wn_get_session_state() <> "SELECTED" Then
 
-                referCallIndex = index
+                sessionIndex = index
                 _CallSessions(index).setRecvCallState(True)
                 _CallSessions(index).wn_set_session_state("INCOMMING")
                 Exit For
@@ -641,7 +640,7 @@ Partial Public Class frm_softphone
         Next
 
         ' All six lines are taken.
-        If referCallIndex = -1 Then
+        If sessionIndex = -1 Then
 
             ' We can't hold more lines, so we reject the call.
             ' Don't worry about that, 486 rejected code just tell Server this
@@ -653,7 +652,7 @@ Partial Public Class frm_softphone
         End If
 
         If existsVideo Then
-            _CallSessions(referCallIndex).setSessionVideo(True)
+            _CallSessions(sessionIndex).setSessionVideo(True)
             Me.Invoke(New MethodInvoker(Sub()
                                             video_form_settigns(True)
                                         End Sub))
@@ -666,13 +665,13 @@ Partial Public Class frm_softphone
         If existsAudio Then
         End If
 
-        _CallSessions(referCallIndex).setSessionId(sessionId)
+        _CallSessions(sessionIndex).setSessionId(sessionId)
         Me.Invoke(New MethodInvoker(Sub() get_session_headers(sipMessage.ToString(), "invite", sessionId)))
 
-        _CallSessions(referCallIndex).wn_set_sessionAudioCodec(audioCodecNames)
-        _CallSessions(referCallIndex).wn_set_sessionVideoCodec(videoCodecNames)
+        _CallSessions(sessionIndex).wn_set_sessionAudioCodec(audioCodecNames)
+        _CallSessions(sessionIndex).wn_set_sessionVideoCodec(videoCodecNames)
 
-        Dim autoAnswer As String = String.Empty
+        Dim callerText As String = String.Empty
 
         Dim has_active_call As Boolean = False
         Dim x As Integer = 0
@@ -691,15 +690,15 @@ Partial Public Class frm_softphone
 
         'Update call details
 
-        _CallSessions(referCallIndex).wn_set_sessionWay("incoming")
-        _CallSessions(referCallIndex).wn_set_sessionLine(referCallIndex)
-        _CallSessions(referCallIndex).wn_set_sessionCallerId(caller)
-        _CallSessions(referCallIndex).wn_set_sessionCallerIdName(callerDisplayName)
-        _CallSessions(referCallIndex).wn_set_sessionAudioCodec(audioCodecNames)
-        _CallSessions(referCallIndex).wn_set_sessionVideoCodec(videoCodecNames)
+        _CallSessions(sessionIndex).wn_set_sessionWay("incoming")
+        _CallSessions(sessionIndex).wn_set_sessionLine(sessionIndex)
+        _CallSessions(sessionIndex).wn_set_sessionCallerId(caller)
+        _CallSessions(sessionIndex).wn_set_sessionCallerIdName(callerDisplayName)
+        _CallSessions(sessionIndex).wn_set_sessionAudioCodec(audioCodecNames)
+        _CallSessions(sessionIndex).wn_set_sessionVideoCodec(videoCodecNames)
 
         Me.Invoke(New MethodInvoker(Sub()
-                                        Me.change_main_line(referCallIndex)
+                                        Me.change_main_line(sessionIndex)
                                     End Sub))
 
         Me.Invoke(New MethodInvoker(Sub()
@@ -708,19 +707,19 @@ Partial Public Class frm_softphone
 
 
         'LIGAÇÃO ATIVA, JÁ ESTA SENDO VISUALIZADA PELO USUARIO.
-        If referCallIndex = _CurrentlyLine Then
+        If sessionIndex = _CurrentlyLine Then
 
             ' Caller text is shown as display name followed by the address in angle brackets, for
             ' example "Sales<sip:100@pbx>".
-            autoAnswer = callerDisplayName
+            callerText = callerDisplayName
 
-            autoAnswer &= "<"
-            autoAnswer &= caller
-            autoAnswer &= ">"
+            callerText &= "<"
+            callerText &= caller
+            callerText &= ">"
 
             Me.Invoke(New MethodInvoker(Sub()
 
-                                            lbl_message.Text = "Chamada de: " & autoAnswer
+                                            lbl_message.Text = "Chamada de: " & callerText
 
 
                                         End Sub))
@@ -759,7 +758,7 @@ Partial Public Class frm_softphone
             End If
 
 
-            If Me._CallSessions(referCallIndex).wn_get_auto_answer = True Then
+            If Me._CallSessions(sessionIndex).wn_get_auto_answer = True Then
                 Me.Invoke(New MethodInvoker(Sub()
                                                 Call softphone_atender(False)
                                             End Sub))

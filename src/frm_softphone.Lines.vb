@@ -41,15 +41,15 @@ Partial Public Class frm_softphone
 
         ' clean_caller_id returns its second argument when it is not blank, so this is the display
         ' name when field 2 has one, else the cleaned URI.
-        Dim full_caller_id = clean_caller_id(line_session(1), line_session(2))
-        Dim caller_name = ""
+        Dim caller_name = clean_caller_id(line_session(1), line_session(2))
+        Dim caller_number = ""
         If line_session(2).Trim <> "" Then
-            caller_name = clean_caller_id(line_session(1), "")
+            caller_number = clean_caller_id(line_session(1), "")
         Else
-            caller_name = full_caller_id
+            caller_number = caller_name
         End If
 
-        add_call_history("PERDIDA", full_caller_id, caller_name)
+        add_call_history("PERDIDA", caller_name, caller_number)
 
         _CallSessions(_CurrentlyLine).reset()
         hide_from_popup()
@@ -441,45 +441,45 @@ Partial Public Class frm_softphone
     '
     '     Performs a clean in the caller id string
     '
-    ' <param name="str">caller id string</param>
+    ' <param name="caller_id">caller id string</param>
     ' <returns>cleaned caller id string</returns>
-    Function clean_caller_id(str As String, callerid As String) As String
-        ' Every failure returns "". This covers a null callerid or str, and a str shorter than 4
-        ' characters, where Substring(0, 4) throws.
+    Function clean_caller_id(caller_id As String, caller_id_name As String) As String
+        ' Every failure returns "". This covers a null caller_id_name or caller_id, and a caller_id
+        ' shorter than 4 characters, where Substring(0, 4) throws.
         Try
-            If callerid.Trim <> "" Then
-                Return callerid
+            If caller_id_name.Trim <> "" Then
+                Return caller_id_name
             End If
 
             'Clean string
-            str = str.Replace("<", "")
-            str = str.Replace(">", "")
+            caller_id = caller_id.Replace("<", "")
+            caller_id = caller_id.Replace(">", "")
 
             'check for sip string colon at the beginning
-            Dim _check = str.Substring(0, 4)
+            Dim _check = caller_id.Substring(0, 4)
             ' Example: "<sip:1001@host>" becomes "1001". A string that starts with "@" is not cut,
             ' since idx must be greater than 0.
             If _check = "sip:" Then
-                str = str.Substring(4)
+                caller_id = caller_id.Substring(4)
             End If
 
-            Dim idx = str.IndexOf("@")
+            Dim idx = caller_id.IndexOf("@")
             If idx > 0 Then
-                str = str.Substring(0, idx)
+                caller_id = caller_id.Substring(0, idx)
             End If
 
 
             If multi_tenancy Then
-                Dim multi_tenancy_idx = str.IndexOf(multi_tenancy_account_separator)
+                Dim multi_tenancy_idx = caller_id.IndexOf(multi_tenancy_account_separator)
                 If multi_tenancy_idx > 0 Then
                     ' Keeps the text after the first separator and skips exactly one character, so
                     ' a longer separator would leave part of it in the result. A leading separator
                     ' is not stripped.
-                    str = str.Substring(multi_tenancy_idx + 1)
+                    caller_id = caller_id.Substring(multi_tenancy_idx + 1)
                 End If
             End If
 
-            Return str
+            Return caller_id
         Catch ex As Exception
             Return ""
         End Try

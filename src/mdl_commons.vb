@@ -64,11 +64,11 @@ Module mdl_commons
             End If
 
             Dim url_comando As String = "a=" & up_sfn & "&v=" & up_sfv & "&m=" & up_sfs & "&p=" & up_sfp
-            Dim _req_json As String = http_requestC(up_check_url, url_comando)
+            Dim resposta As String = http_requestC(up_check_url, url_comando)
 
-            If _req_json = "ERRO_EMPTY" Or _req_json = "ERRO_EXEPTION" Then Return True
+            If resposta = "ERRO_EMPTY" Or resposta = "ERRO_EXEPTION" Then Return True
 
-            Dim cTemp() As String = _req_json.Split("|")
+            Dim cTemp() As String = resposta.Split("|")
             Dim _v As String = cTemp(0)
             Dim _l As String = cTemp(1)
 
@@ -89,15 +89,15 @@ Module mdl_commons
         Dim comando_requisicao As String = "comando=AutenticaUsuario&Login=" & Uri.EscapeDataString(login) & "&Senha=" & Uri.EscapeDataString(senha) & "&Retorno=1"
         Dim retorno_requisicao As String = ""
 
-        Dim n_t As Integer = 0
+        Dim tentativas As Integer = 0
 
-        While n_t < 20
+        While tentativas < 20
             retorno_requisicao = mivetro_request(comando_requisicao)
             If retorno_requisicao <> "ERRO_EXEPTION" And retorno_requisicao <> "ERRO_EMPTY" Then
-                n_t = 30
+                tentativas = 30
                 Exit While
             Else
-                n_t = n_t + 1
+                tentativas = tentativas + 1
                 retorno_requisicao = ""
             End If
         End While
@@ -112,11 +112,11 @@ Module mdl_commons
 
         Try
 
-            Dim _u As String = "http://" & My.Settings.sip_server & "/webservice/index_sp.php?" & comando
+            Dim url As String = "http://" & My.Settings.sip_server & "/webservice/index_sp.php?" & comando
             Dim valor_uncache As Long = Math.Round(DateTime.UtcNow.Subtract(New DateTime(1970, 1, 1)).TotalMilliseconds)
             Dim uncache As String = valor_uncache.ToString & "-" & My.Settings.sip_username
 
-            _u = _u & "&uncache=" & uncache
+            url = url & "&uncache=" & uncache
 
             Dim _webClientC As New System.Net.WebClient
             Dim _responseC As String
@@ -127,7 +127,7 @@ Module mdl_commons
             System.Net.ServicePointManager.Expect100Continue = True
             System.Net.ServicePointManager.SecurityProtocol = System.Net.SecurityProtocolType.Tls12
 
-            _responseC = _webClientC.DownloadString(_u)
+            _responseC = _webClientC.DownloadString(url)
             Dim resheards As String = _webClientC.ResponseHeaders.ToString()
 
             If Not _responseC.Trim() = "" Then
@@ -1586,20 +1586,20 @@ ErrorHandler:
 
         If url.Trim = "" Then Return
 
-        Dim _var() As String
-        _var = frm_softphone._CallSessions(frm_softphone._CurrentlyLine).wn_get_session()
+        Dim line_session() As String
+        line_session = frm_softphone._CallSessions(frm_softphone._CurrentlyLine).wn_get_session()
         Dim nNumero As String = ""
         Dim cti_id As String = frm_softphone._CallSessions(frm_softphone._CurrentlyLine).wn_get_cti_id()
         Dim cti_agent_id As String = frm_softphone._CallSessions(frm_softphone._CurrentlyLine).wn_get_cti_agent_id()
 
-        If _var(11) = "True" Or _var(12) = "True" Then
+        If line_session(11) = "True" Or line_session(12) = "True" Then
             Try
-                If _var(5) = "outgoing" Then
-                    nNumero = _var(3)
+                If line_session(5) = "outgoing" Then
+                    nNumero = line_session(3)
                 Else
-                    nNumero = frm_softphone.clean_caller_id(_var(1), _var(2))
-                    If Not _var(2).Trim = "" Then
-                        Dim nNumero2 As String = frm_softphone.clean_caller_id(_var(1), "")
+                    nNumero = frm_softphone.clean_caller_id(line_session(1), line_session(2))
+                    If Not line_session(2).Trim = "" Then
+                        Dim nNumero2 As String = frm_softphone.clean_caller_id(line_session(1), "")
                         If Not nNumero2 = nNumero Then nNumero = nNumero2
                     End If
                 End If

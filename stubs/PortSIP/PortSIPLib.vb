@@ -646,12 +646,12 @@ Namespace PortSIP
             Return 0
         End Function
 
-        ''' <summary>Answers incoming calls with 302 to forwardTo: all of them, or (forwardMode True)
+        ''' <summary>Answers incoming calls with 302 to forwardTo: all of them, or (forBusyOnly True)
         ''' only those rejected as busy (486).</summary>
-        Public Function enableCallForward(forwardMode As Boolean, forwardTo As String) As Integer
+        Public Function enableCallForward(forBusyOnly As Boolean, forwardTo As String) As Integer
             If String.IsNullOrEmpty(forwardTo) Then Return -1
             SyncLock _lock
-                _forwardBusyOnly = forwardMode
+                _forwardBusyOnly = forBusyOnly
                 _forwardTo = TargetUri(forwardTo)
             End SyncLock
             Return 0
