@@ -113,8 +113,7 @@ Public Class frm_minimal_settings
     Private Sub frm_minimal_settings_Load(sender As Object, e As EventArgs) Handles Me.Load
         ' The size at load becomes the maximum, so the window cannot grow. Resize also undoes
         ' maximizing.
-        Dim MaxSize As New Size(Me.Width, Me.Height)
-        Me.MaximumSize = MaxSize
+        Me.MaximumSize = New Size(Me.Width, Me.Height)
     End Sub
 
     Private Sub frm_minimal_settings_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Resize

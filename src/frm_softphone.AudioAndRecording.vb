@@ -103,10 +103,9 @@ Partial Public Class frm_softphone
     Private Sub frm_softphone_KeyDown(sender As Object, e As KeyEventArgs) Handles Me.KeyDown
         ' Keys.Control must be the only modifier, so Ctrl+Shift+V does not match.
         If (e.Modifiers = Keys.Control) AndAlso (e.KeyCode = Keys.V) Then
-            Dim tempCell As String = Clipboard.GetText()
             ' Only digit characters are kept, e.g. "(11) 9876-5432" becomes "1198765432". The
             ' display is cleared before they are added.
-            Dim value As String = limpa_string_clip_board(tempCell)
+            Dim value As String = limpa_string_clip_board(Clipboard.GetText())
             softphone_clean_display()
             lbl_display.Text = lbl_display.Text & value
 
@@ -175,8 +174,7 @@ Partial Public Class frm_softphone
 
                     ' A nonzero start result is logged at level 3; the stop result is not checked.
                     If Not ret = 0 Then
-                        Dim erro As String = "Erro ao iniciar gravação"
-                        add_sip_log(erro, 3)
+                        add_sip_log("Erro ao iniciar gravação", 3)
                     End If
                 Else
                     _sdkLib.stopRecord(_CallSessions(_CurrentlyLine).getSessionId())

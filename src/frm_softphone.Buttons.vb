@@ -95,7 +95,7 @@ Partial Public Class frm_softphone
         Try
             ' AndAlso keeps the session array from being read before the SIP stack is initialised.
             If _SIPInited AndAlso _CallSessions(_CurrentlyLine).getSessionState Then
-                Dim res As Integer = _sdkLib.sendDtmf(_CallSessions(_CurrentlyLine).getSessionId(), PortSIP.DTMF_METHOD.DTMF_RFC2833, digital, 160, False)
+                _sdkLib.sendDtmf(_CallSessions(_CurrentlyLine).getSessionId(), PortSIP.DTMF_METHOD.DTMF_RFC2833, digital, 160, False)
                 ' The local tone is played only after sendDtmf has been called.
                 play_local_dtmf(key)
             Else
@@ -105,7 +105,7 @@ Partial Public Class frm_softphone
                 Call softphone_idle_time_update()
             End If
         Catch ex As Exception
-            writeExeption(ex.Message.ToString)
+            writeExeption(ex.Message)
         End Try
 
     End Sub
@@ -293,8 +293,6 @@ Partial Public Class frm_softphone
     ''' Before SIP is initialised the slider moves but no volume is applied.
     ''' </summary>
     Private Sub trk_microphone_Scroll(sender As Object, e As ScrollEventArgs) Handles trk_microphone.Scroll
-        Dim nivel As Double = ((Me.trk_microphone.Value * 100) / Me.trk_microphone.Maximum)
-
         If Not _SIPInited Then
             Exit Sub
         End If
@@ -303,8 +301,6 @@ Partial Public Class frm_softphone
     End Sub
 
     Private Sub trk_speaker_Scroll(sender As Object, e As ScrollEventArgs) Handles trk_speaker.Scroll
-        ' nivel is computed here but never used.
-        Dim nivel As Double = ((Me.trk_speaker.Value * 100) / Me.trk_speaker.Maximum)
         If Not _SIPInited Then
             Exit Sub
         End If
@@ -517,8 +513,6 @@ Partial Public Class frm_softphone
 #End Region
 
     Private Sub trk_speaker2_Scroll(sender As Object, e As EventArgs) Handles trk_speaker2.Scroll
-
-        Dim nivel As Double = ((Me.trk_speaker2.Value * 100) / Me.trk_speaker2.Maximum)
 
         If Not _SIPInited Then
             Exit Sub
@@ -859,9 +853,7 @@ Partial Public Class frm_softphone
         ' A return value of 0 from createAudioConference is the only result treated as success.
         If nResult = 0 Then
 
-            Dim result1 As String = "Conferencia criada com sucesso."
-
-            Call add_sip_log(result1, 0)
+            Call add_sip_log("Conferencia criada com sucesso.", 0)
 
             ' The flag is set before the join loop runs.
             CALL_CONFERENCE = True
@@ -879,8 +871,7 @@ Partial Public Class frm_softphone
             frm_video.localVideoPanel.Refresh()
 
         Else
-            Dim result_error As String = "Falha ao criar conferencia"
-            Call add_sip_log(result_error, 0)
+            Call add_sip_log("Falha ao criar conferencia", 0)
             ' On failure the flag is left False, so the next click tries to create the conference
             ' again.
             CALL_CONFERENCE = False
@@ -915,8 +906,7 @@ Partial Public Class frm_softphone
 
         Next
         _sdkLib.destroyConference()
-        Dim result As String = "Conferencia Finalizada"
-        Call add_sip_log(result, 0)
+        Call add_sip_log("Conferencia Finalizada", 0)
         ' The flag and the button image are cleared here as well as in the click handler, because
         ' finaliza_conferencia is public and can be called on its own (tmr_session does so).
         CALL_CONFERENCE = False

@@ -447,7 +447,6 @@ Partial Public Class frm_softphone
             Return
         End If
 
-        Dim listnr As Integer = -1
         Dim loopn As Integer
         ' Lines run 1 to 6. The first with no active session, no ringing call and not SELECTED is
         ' chosen, passed as loopn - 1 for the zero-based combo box. If none qualifies, the current
@@ -471,10 +470,7 @@ Partial Public Class frm_softphone
         Me.lbl_display.Text = ""
         Me.lbl_message.Text = ""
 
-        Dim sn As String = ""
-        sn = sn & "Ramal " & clean_caller_id(My.Settings.sip_username, "")
-
-        Me.lbl_message.Text = sn
+        Me.lbl_message.Text = "Ramal " & clean_caller_id(My.Settings.sip_username, "")
 
         ' Marks the current line IDLE. Selecting an already SELECTED line comes through here.
         _CallSessions(_CurrentlyLine).wn_set_session_state("IDLE")
@@ -569,8 +565,7 @@ Partial Public Class frm_softphone
         End Select
 
         If Not _SIPInited OrElse (My.Settings.sip_register AndAlso Not _SIPLogined) Then
-            Dim sn As String = "O ramal não encontra-se registrado"
-            add_sip_log(sn, 0)
+            add_sip_log("O ramal não encontra-se registrado", 0)
             Return
         End If
 
@@ -622,8 +617,7 @@ Partial Public Class frm_softphone
         digits = digits.Replace("#", "")
         If Not IsNumeric(digits) Then
             Me.lbl_display.Text = ""
-            Dim sn As String = "Informe o número"
-            add_sip_log(sn, 0)
+            add_sip_log("Informe o número", 0)
             Return
         End If
 
@@ -636,8 +630,7 @@ Partial Public Class frm_softphone
         Dim idx = _CurrentlyLine
         Try
             If _CallSessions(idx).getSessionState() OrElse _CallSessions(idx).getRecvCallState() Then
-                Dim sn As String = "Linha ocupada"
-                add_sip_log(sn, 0)
+                add_sip_log("Linha ocupada", 0)
                 Return
             End If
         Catch ex As Exception
@@ -671,8 +664,7 @@ Partial Public Class frm_softphone
         ' A session id of zero or less means no call was created; the line keeps its previous
         ' state.
         If local_session_id <= 0 Then
-            Dim sn As String = "Erro"
-            add_sip_log(sn, 0)
+            add_sip_log("Erro", 0)
             Return
         End If
 
@@ -710,8 +702,7 @@ Partial Public Class frm_softphone
                 Dim ret As Integer = _sdkLib.sendVideo(_CallSessions(_CurrentlyLine).getSessionId(), True)
                 ' On failure the video form is hidden again; the call itself carries on.
                 If ret <> 0 Then
-                    Dim line = "Falha ao enviar video"
-                    add_sip_log(line, 0)
+                    add_sip_log("Falha ao enviar video", 0)
                     frm_video.Hide()
                     Return
                 End If
@@ -762,16 +753,14 @@ Partial Public Class frm_softphone
         If _CallSessions(_CurrentlyLine).getRecvCallState() Then
             _sdkLib.rejectCall(_CallSessions(_CurrentlyLine).getSessionId(), 486)
             _CallSessions(_CurrentlyLine).reset()
-            Dim print_line = "Chamada Rejeitada"
-            add_sip_log(print_line, 0)
+            add_sip_log("Chamada Rejeitada", 0)
             hide_from_popup()
             Return
         End If
         If _CallSessions(_CurrentlyLine).getSessionState() Then
             _sdkLib.hangUp(_CallSessions(_CurrentlyLine).getSessionId())
             'ON_HANGUP
-            Dim print_line = "Chamada Finalizada"
-            add_sip_log(print_line, 0)
+            add_sip_log("Chamada Finalizada", 0)
             on_hangup()
             _CallSessions(_CurrentlyLine).reset()
             softphone_parar_video()
@@ -780,8 +769,7 @@ Partial Public Class frm_softphone
             ' The microphone is unmuted only when no other line still has an active channel, so
             ' mute carries over to the remaining calls.
             If APP_MUTE_MIC = True Then
-                Dim cncc As Integer = count_active_channels()
-                If cncc < 1 Then
+                If count_active_channels() < 1 Then
                     softphone_mute(False, False)
                 End If
             End If
@@ -815,7 +803,7 @@ Partial Public Class frm_softphone
         ' Acts on the line that is current after the change. The current SELECTED line goes back to
         ' IDLE through softphone_limpar, so selecting it twice toggles it; a line that the change
         ' itself made SELECTED gets the dial tone.
-        Select Case CStr(_CallSessions(_CurrentlyLine).wn_get_session_state())
+        Select Case _CallSessions(_CurrentlyLine).wn_get_session_state()
 
             Case "INCOMMING"
 
@@ -847,8 +835,7 @@ Partial Public Class frm_softphone
         End If
         If Not _CallSessions(_CurrentlyLine).getRecvCallState() Then
             ' This line has not Call Income
-            Dim print_line As String = "Não há chamada tocando na linha atual"
-            add_sip_log(print_line, 0)
+            add_sip_log("Não há chamada tocando na linha atual", 0)
             Return
         End If
 
@@ -874,8 +861,7 @@ Partial Public Class frm_softphone
         Dim nret As Integer = _sdkLib.answerCall(_CallSessions(_CurrentlyLine).getSessionId(),
             video_chamadas)
         If nret = 0 Then
-            Dim print_line = "Chamada Atendida"
-            add_sip_log(print_line, 0)
+            add_sip_log("Chamada Atendida", 0)
             pnl_desligar.BringToFront()
             img_key_pad.BringToFront()
             Application.DoEvents()
@@ -885,8 +871,7 @@ Partial Public Class frm_softphone
             ' here: the popup and the ring go, and the call is not logged as answered.
             _CallSessions(_CurrentlyLine).reset()
 
-            Dim message As String = display_error_message(nret)
-            add_sip_log(message, 0)
+            add_sip_log(display_error_message(nret), 0)
             hide_from_popup()
             stop_ring_phone()
             Return

@@ -46,7 +46,7 @@ Partial Public Class frm_softphone
 
             ' These strings must match those stored by wn_set_session_state exactly, including the
             ' spelling "INCOMMING". An unknown state just clears the display.
-            Select Case CStr(_CallSessions(_CurrentlyLine).wn_get_session_state())
+            Select Case _CallSessions(_CurrentlyLine).wn_get_session_state()
 
                 Case "IDLE"
                     softphone_limpar()
@@ -485,8 +485,7 @@ Partial Public Class frm_softphone
         ' line.
         If APP_MUTE_MIC = True Then
             'get active channels
-            Dim _active_channels As Integer = count_active_channels()
-            If _active_channels < 1 Then
+            If count_active_channels() < 1 Then
                 Me.Invoke(New MethodInvoker(Sub()
                                                 Call softphone_mute(False, False)
                                             End Sub))
@@ -617,9 +616,7 @@ Partial Public Class frm_softphone
 
         End Sub))
 
-        Dim active_channels As Integer = count_active_channels()
-
-        If active_channels = 0 Then _CurrentlyLine = 1
+        If count_active_channels() = 0 Then _CurrentlyLine = 1
 
         Dim sessionIndex As Integer = -1
 

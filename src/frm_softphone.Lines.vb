@@ -29,11 +29,9 @@ Partial Public Class frm_softphone
     Public Sub softphone_rejeitar()
         stop_ring_phone()
         clean_display = True
-        Dim SessionId As Integer = _
-            _CallSessions(_CurrentlyLine).getSessionId
         ' Rejects with SIP status 486 (Busy Here) after the ring stops, so the local ring never
         ' outlasts the rejected call.
-        _sdkLib.rejectCall(SessionId, 486)
+        _sdkLib.rejectCall(_CallSessions(_CurrentlyLine).getSessionId, 486)
 
         ' The session fields are read before reset() below, so the caller data must be captured
         ' here to be logged as missed.
@@ -55,8 +53,7 @@ Partial Public Class frm_softphone
         hide_from_popup()
         pnl_chamar.BringToFront()
         img_key_pad.BringToFront()
-        Dim msg = "Chamada rejeitada"
-        add_sip_log(msg, 0)
+        add_sip_log("Chamada rejeitada", 0)
     End Sub
 
     Private Sub trk_microphone_Scroll_1(sender As Object, e As EventArgs)
@@ -77,8 +74,7 @@ Partial Public Class frm_softphone
         Dim _n = Now
         ' The time part uses the current culture's long time pattern, so text parsed later with
         ' Date.Parse depends on the same culture.
-        Dim _str_date As String = _n.ToString("yyyy-MM-dd") & " " & _n.ToLongTimeString
-        Return _str_date
+        Return _n.ToString("yyyy-MM-dd") & " " & _n.ToLongTimeString
     End Function
 
     Function count_open_channels() As Integer
@@ -155,12 +151,10 @@ Partial Public Class frm_softphone
             tmr_blink_state_hold -= 1
         End If
 
-        Dim check_current_session_state As String = _CallSessions(_CurrentlyLine).wn_get_session_state
-        If check_current_session_state = "SELECTED" Then
-            Dim current_time = Now
+        If _CallSessions(_CurrentlyLine).wn_get_session_state = "SELECTED" Then
             ' DateDiff counts whole seconds. A SELECTED line with no change for 31 s or more is
             ' cleared.
-            Dim time_idle = DateDiff(DateInterval.Second, last_change_idle_time, current_time)
+            Dim time_idle = DateDiff(DateInterval.Second, last_change_idle_time, Now)
             If time_idle > 30 Then
                 softphone_limpar()
             End If
@@ -200,9 +194,8 @@ Partial Public Class frm_softphone
 
         For ccx As Integer = 1 To 6
             Dim line_session = _CallSessions(ccx).wn_get_session()
-            Dim check_line_state As String = _CallSessions(ccx).wn_get_session_state
 
-            Select Case check_line_state
+            Select Case _CallSessions(ccx).wn_get_session_state
                 Case "IDLE"
                     setLineButtonIdle(ccx)
 
@@ -281,7 +274,7 @@ Partial Public Class frm_softphone
                 ' their previous text, but the caller display is still updated.
                 Try
                     ' Field 8 holds '#'-separated codecs. Only the first is shown.
-                    Dim _codecs = session(8).Split(New Char() {CType("#", Char)})
+                    Dim _codecs = session(8).Split(New Char() {"#"c})
                     lbl_codec.Text = _codecs(0)
 
                     Dim _ts = Now
@@ -289,8 +282,7 @@ Partial Public Class frm_softphone
                     ' gives 65 s, shown as 00:01:05.
                     Dim _ta = Date.Parse(session(4))
                     Dim _tdiff = DateDiff(DateInterval.Second, _ta, _ts)
-                    Dim _time_call = TimeSpan.FromSeconds(_tdiff).ToString
-                    lbl_calltime.Text = _time_call
+                    lbl_calltime.Text = TimeSpan.FromSeconds(_tdiff).ToString
                 Catch ex As Exception
                 End Try
 
@@ -299,8 +291,7 @@ Partial Public Class frm_softphone
                 If session(5) = "outgoing" Then
                     lbl_display.Text = session(3)
                 Else
-                    Dim _check_ = clean_caller_id(session(1), session(2))
-                    lbl_display.Text = _check_
+                    lbl_display.Text = clean_caller_id(session(1), session(2))
 
                     ' When a display name exists, the bare number also goes to lbl_message, unless
                     ' it equals what is already displayed.
@@ -456,10 +447,9 @@ Partial Public Class frm_softphone
             caller_id = caller_id.Replace(">", "")
 
             'check for sip string colon at the beginning
-            Dim _check = caller_id.Substring(0, 4)
             ' Example: "<sip:1001@host>" becomes "1001". A string that starts with "@" is not cut,
             ' since idx must be greater than 0.
-            If _check = "sip:" Then
+            If caller_id.Substring(0, 4) = "sip:" Then
                 caller_id = caller_id.Substring(4)
             End If
 
@@ -693,8 +683,7 @@ Partial Public Class frm_softphone
             Dim device_number = get_device_to_play()
 
             If device_number = -1 Then
-                Dim ringback = AppDomain.CurrentDomain.BaseDirectory + "Ringback_tone.wav"
-                My.Computer.Audio.Play(ringback, AudioPlayMode.Background)
+                My.Computer.Audio.Play(ringback_file_path, AudioPlayMode.Background)
             Else
                 ringback_sound.Stop()
                 ringback_file.Position = 0 'fix
@@ -728,11 +717,8 @@ Partial Public Class frm_softphone
     ''' timer from being restarted while it already runs.
     ''' </summary>
     Sub start_ring_phone()
-        Dim count_lines = count_active_channels()
-
-        If count_lines > 0 Then
-            Dim _beep = AppDomain.CurrentDomain.BaseDirectory + "Beep.wav"
-            My.Computer.Audio.Play(_beep, AudioPlayMode.BackgroundLoop)
+        If count_active_channels() > 0 Then
+            My.Computer.Audio.Play(AppDomain.CurrentDomain.BaseDirectory + "Beep.wav", AudioPlayMode.BackgroundLoop)
         Else
             If Not SF_IS_RINGING Then
                 SF_IS_RINGING = True
@@ -773,12 +759,9 @@ Partial Public Class frm_softphone
 
     Sub start_dial_tone()
         Try
-            Dim check_current_session_state As String = _CallSessions(_CurrentlyLine).wn_get_session_state
-
             ' The dial tone plays once, and only on a line in SELECTED state.
-            If check_current_session_state = "SELECTED" Then
-                Dim _dial_tone = AppDomain.CurrentDomain.BaseDirectory + "Line.wav"
-                My.Computer.Audio.Play(_dial_tone)
+            If _CallSessions(_CurrentlyLine).wn_get_session_state = "SELECTED" Then
+                My.Computer.Audio.Play(AppDomain.CurrentDomain.BaseDirectory + "Line.wav")
             End If
         Catch ex As Exception
         End Try

@@ -69,11 +69,8 @@ Module mdl_commons
             If resposta = "ERRO_EMPTY" Or resposta = "ERRO_EXEPTION" Then Return True
 
             Dim cTemp() As String = resposta.Split("|")
-            Dim _v As String = cTemp(0)
-            Dim _l As String = cTemp(1)
-
-            up_dw_nv = _v
-            up_dw_url = _l
+            up_dw_nv = cTemp(0)
+            up_dw_url = cTemp(1)
 
             Return False
 
@@ -128,7 +125,6 @@ Module mdl_commons
             System.Net.ServicePointManager.SecurityProtocol = System.Net.SecurityProtocolType.Tls12
 
             _responseC = _webClientC.DownloadString(url)
-            Dim resheards As String = _webClientC.ResponseHeaders.ToString()
 
             If Not _responseC.Trim() = "" Then
                 Return _responseC
@@ -166,9 +162,7 @@ Module mdl_commons
 
             str_final = "[" & _time & "] " & str_final
 
-            Dim num_reg As Integer = frm_sip_log.lst_sip_log.Items.Count
-
-            If num_reg >= 1000 Then
+            If frm_sip_log.lst_sip_log.Items.Count >= 1000 Then
                 frm_sip_log.lst_sip_log.Items.RemoveAt(0)
             End If
 
@@ -203,9 +197,7 @@ Module mdl_commons
 
             str_final = "[" & _time & "] " & str_final
 
-            Dim num_reg As Integer = frm_sip_log.lst_sip_log.Items.Count
-
-            If num_reg >= 1000 Then
+            If frm_sip_log.lst_sip_log.Items.Count >= 1000 Then
                 frm_sip_log.lst_sip_log.Items.RemoveAt(0)
             End If
 
@@ -260,7 +252,7 @@ Module mdl_commons
             Return appDataFolder
 
         Catch ex As Exception
-            writeExeption(ex.Message.ToString)
+            writeExeption(ex.Message)
             GoTo ErrorHandler
         End Try
 
@@ -278,7 +270,7 @@ ErrorHandler:
             Return appDataFolder
 
         Catch ex As Exception
-            writeExeption(ex.Message.ToString)
+            writeExeption(ex.Message)
             GoTo ErrorHandler
         End Try
 
@@ -296,7 +288,7 @@ ErrorHandler:
             Return appDataFolder
 
         Catch ex As Exception
-            writeExeption(ex.Message.ToString)
+            writeExeption(ex.Message)
             GoTo ErrorHandler
         End Try
 
@@ -314,7 +306,7 @@ ErrorHandler:
             Return appDataFolder
 
         Catch ex As Exception
-            writeExeption(ex.Message.ToString)
+            writeExeption(ex.Message)
             GoTo ErrorHandler
         End Try
 
@@ -337,7 +329,7 @@ ErrorHandler:
             End If
 
         Catch ex As Exception
-            writeExeption(ex.Message.ToString)
+            writeExeption(ex.Message)
             GoTo ErrorHandler
         End Try
 
@@ -359,7 +351,7 @@ ErrorHandler:
             End If
 
         Catch ex As Exception
-            writeExeption(ex.Message.ToString)
+            writeExeption(ex.Message)
             GoTo ErrorHandler
         End Try
 
@@ -389,12 +381,10 @@ ErrorHandler:
 
         If status = True Then
             mnuontop.Image = frm_softphone.img_lib_menu_item_on.Image
-            Dim log As String = "Sobrepor ativado"
-            add_sip_log(log, 0)
+            add_sip_log("Sobrepor ativado", 0)
         Else
             mnuontop.Image = frm_softphone.img_lib_menu_item_off.Image
-            Dim log As String = "Sobrepor desativado"
-            add_sip_log(log, 0)
+            add_sip_log("Sobrepor desativado", 0)
         End If
 
     End Sub
@@ -429,7 +419,7 @@ ErrorHandler:
             Return _respose
 
         Catch ex As Exception
-            writeExeption(ex.Message.ToString)
+            writeExeption(ex.Message)
             Return "ERRO_EXEPTION"
         End Try
 
@@ -620,7 +610,7 @@ ErrorHandler:
             Return appDataFolder
 
         Catch ex As Exception
-            Console.Error.WriteLine(ex.Message.ToString)
+            Console.Error.WriteLine(ex.Message)
             GoTo ErrorHandler
         End Try
 
@@ -656,7 +646,7 @@ ErrorHandler:
             Return True
 
         Catch ex As Exception
-            Console.Error.WriteLine(ex.Message.ToString)
+            Console.Error.WriteLine(ex.Message)
             GoTo ErrorHandler
         End Try
 
@@ -1552,7 +1542,7 @@ ErrorHandler:
         Try
             If Not System.IO.Directory.Exists(pasta) Then System.IO.Directory.CreateDirectory(pasta)
         Catch ex As Exception
-            writeExeption(ex.Message.ToString)
+            writeExeption(ex.Message)
         End Try
     End Sub
 
@@ -1617,14 +1607,13 @@ ErrorHandler:
 
             Try
                 Dim _webClientC As New System.Net.WebClient
-                Dim _responseC As String
 
                 _webClientC.Encoding = System.Text.Encoding.UTF8
                 _webClientC.Headers.Add("user-agent", "Mozilla/4.0 (compatible; MSIE 6.0; Windows NT 5.2; .NET CLR 1.0.3705;)")
                 System.Net.ServicePointManager.Expect100Continue = True
                 System.Net.ServicePointManager.SecurityProtocol = System.Net.SecurityProtocolType.Tls12
 
-                _responseC = _webClientC.DownloadString(url)
+                _webClientC.DownloadString(url)
             Catch ex As Exception
 
             End Try

@@ -115,8 +115,7 @@ Module mod_systray
         mnuSoftphone.Visible = False
         ' Only on-top starts from the saved setting; do-not-disturb and forwarding always start
         ' with the off image.
-        Dim ontop As Boolean = My.Settings.app_aways_on_top
-        If ontop = True Then
+        If My.Settings.app_aways_on_top = True Then
             mnuontop.Image = frm_softphone.img_lib_menu_item_on.Image
         Else
             mnuontop.Image = frm_softphone.img_lib_menu_item_off.Image
