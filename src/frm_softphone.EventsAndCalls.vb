@@ -451,7 +451,7 @@ Partial Public Class frm_softphone
         ' Lines run 1 to 6. The first with no active session, no ringing call and not SELECTED is
         ' chosen, passed as loopn - 1 for the zero-based combo box. If none qualifies, the current
         ' line stays.
-        For loopn = 1 To 6
+        For loopn = LINE_BASE To MAX_LINES
 
             If (Not _CallSessions(loopn).getSessionState()) AndAlso (Not _CallSessions(loopn).getRecvCallState()) Then
 

@@ -180,7 +180,7 @@ Partial Public Class frm_softphone
 
         ' All six sessions are created and reset before startup_softphone runs, since the
         ' callbacks index _CallSessions directly.
-        For i As Integer = 1 To 6
+        For i As Integer = LINE_BASE To MAX_LINES
             Me._CallSessions(i) = New Session
 
             Call Me._CallSessions(i).reset()
@@ -560,7 +560,7 @@ Partial Public Class frm_softphone
             'REFER CALL FAILED, RECOVER THE ORIGIN CALL
             Dim originCallLineNumber As Integer = -1
 
-            For i As Integer = 1 To 6
+            For i As Integer = LINE_BASE To MAX_LINES
 
                 If _CallSessions(i).getSessionId() = _CallSessions(sessionIndex).getOriginCallSessionId() Then
                     originCallLineNumber = i
@@ -620,7 +620,7 @@ Partial Public Class frm_softphone
 
         Dim sessionIndex As Integer = -1
 
-        For index As Integer = 1 To 6
+        For index As Integer = LINE_BASE To MAX_LINES
 
             ' Take the first line with no call in progress, no incoming call pending and not
             ' "SELECTED". It is marked as receiving and "INCOMMING" at once, before the session id
@@ -675,7 +675,7 @@ Partial Public Class frm_softphone
 
         ' The new line has its receive flag set but not its session state, so this scan finds only
         ' other calls already in progress.
-        For x = 1 To 6
+        For x = LINE_BASE To MAX_LINES
             If _CallSessions(x).getSessionState() Then
                 has_active_call = True
                 Exit For

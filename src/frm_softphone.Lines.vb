@@ -80,7 +80,7 @@ Partial Public Class frm_softphone
     Function count_open_channels() As Integer
         Dim _count As Integer = 0
         ' Sessions are addressed by line number 1 to 6 here.
-        For ccx As Integer = 1 To 6
+        For ccx As Integer = LINE_BASE To MAX_LINES
             Dim line_session = _CallSessions(ccx).wn_get_session()
             ' Or does not short-circuit, so all three fields are evaluated. CType throws unless
             ' field 12 holds a Boolean-convertible string such as "True" or "False".
@@ -93,7 +93,7 @@ Partial Public Class frm_softphone
 
     Function count_active_channels() As Integer
         Dim _count As Integer = 0
-        For ccx As Integer = 1 To 6
+        For ccx As Integer = LINE_BASE To MAX_LINES
             Dim line_session = _CallSessions(ccx).wn_get_session()
             If line_session(11) = "True" Then
                 _count += 1
@@ -192,7 +192,7 @@ Partial Public Class frm_softphone
             lbl_test_call_conference.Rows.Clear()
         End If
 
-        For ccx As Integer = 1 To 6
+        For ccx As Integer = LINE_BASE To MAX_LINES
             Dim line_session = _CallSessions(ccx).wn_get_session()
 
             Select Case _CallSessions(ccx).wn_get_session_state

@@ -7,7 +7,7 @@ Partial Public Class frm_softphone
     ''' <summary>
     ''' Slots 1 to 6 hold the call lines. Index 0 is never read by the loops here.
     ''' </summary>
-    Friend _CallSessions(6) As Session
+    Friend _CallSessions(MAX_LINES) As Session
 
     Private SESSION_COUNTER As Double = 0
 
@@ -105,7 +105,7 @@ Partial Public Class frm_softphone
     ''' </summary>
     Private Function findSession(ByVal sessionId As Integer) As Integer
         Dim index As Integer = -1
-        For i As Integer = 1 To 6
+        For i As Integer = LINE_BASE To MAX_LINES
             If _CallSessions(i).getSessionId() = sessionId Then
                 index = i
                 Exit For
@@ -218,7 +218,7 @@ Partial Public Class frm_softphone
 
     Friend Sub deRegisterFromServer()
         If Not _SIPInited Then Return
-        For i As Integer = 1 To 6
+        For i As Integer = LINE_BASE To MAX_LINES
             If _CallSessions(i).getRecvCallState() Then
                 ' 486 is SIP "Busy Here": ringing incoming calls are refused, while established
                 ' ones are hung up.
@@ -410,7 +410,7 @@ Partial Public Class frm_softphone
     ''' </summary>
     Public Sub unregister_sip()
         If Not _SIPInited Then Return
-        For i As Integer = 1 To 6
+        For i As Integer = LINE_BASE To MAX_LINES
             If _CallSessions(i).getRecvCallState() Then
                 _sdkLib.rejectCall(_CallSessions(i).getSessionId(), 486)
             ElseIf _CallSessions(i).getSessionState() Then
@@ -482,7 +482,7 @@ Partial Public Class frm_softphone
 
         logPath = mdl_commons.get_log_path()
 
-        rt = _sdkLib.initialize(transport, "0.0.0.0", localPort, PORTSIP_LOG_LEVEL.PORTSIP_LOG_NONE, logPath, 6, APP_SIP_UA, 0, 0, "\", "", False)
+        rt = _sdkLib.initialize(transport, "0.0.0.0", localPort, PORTSIP_LOG_LEVEL.PORTSIP_LOG_NONE, logPath, MAX_LINES, APP_SIP_UA, 0, 0, "\", "", False)
 
         ' On failure only the handlers are released, since the SDK never initialised.
         If rt <> 0 Then
