@@ -754,7 +754,7 @@ Partial Public Class frm_softphone
             _sdkLib.rejectCall(_CallSessions(_CurrentlyLine).getSessionId(), 486)
             _CallSessions(_CurrentlyLine).reset()
             add_sip_log("Chamada Rejeitada", 0)
-            hide_from_popup()
+            hide_frm_popup()
             Return
         End If
         If _CallSessions(_CurrentlyLine).getSessionState() Then
@@ -764,7 +764,7 @@ Partial Public Class frm_softphone
             on_hangup()
             _CallSessions(_CurrentlyLine).reset()
             softphone_parar_video()
-            hide_from_popup()
+            hide_frm_popup()
             stop_ringback_tone()
             ' The microphone is unmuted only when no other line still has an active channel, so
             ' mute carries over to the remaining calls.
@@ -777,7 +777,7 @@ Partial Public Class frm_softphone
         pnl_chamar.BringToFront()
         img_key_pad.BringToFront()
         clean_display = True
-        hide_from_popup()
+        hide_frm_popup()
     End Sub
 
     Public Sub softphone_idle_time_update()
@@ -872,7 +872,7 @@ Partial Public Class frm_softphone
             _CallSessions(_CurrentlyLine).reset()
 
             add_sip_log(display_error_message(nret), 0)
-            hide_from_popup()
+            hide_frm_popup()
             stop_ring_phone()
             Return
         End If
@@ -900,7 +900,7 @@ Partial Public Class frm_softphone
         add_call_history("ATENDIDA", caller_name, caller_number)
 
         'HIDE THE INCOMING CALL POPUP
-        hide_from_popup()
+        hide_frm_popup()
         stop_ring_phone()
 
 

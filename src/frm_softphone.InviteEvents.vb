@@ -509,7 +509,7 @@ Partial Public Class frm_softphone
 
                                             End Sub))
 
-        Me.Invoke(New MethodInvoker(AddressOf hide_from_popup))
+        Me.Invoke(New MethodInvoker(AddressOf hide_frm_popup))
 
         Me.Invoke(New MethodInvoker(AddressOf stop_ringback_tone))
 

@@ -50,7 +50,7 @@ Partial Public Class frm_softphone
         add_call_history("PERDIDA", caller_name, caller_number)
 
         _CallSessions(_CurrentlyLine).reset()
-        hide_from_popup()
+        hide_frm_popup()
         pnl_chamar.BringToFront()
         img_key_pad.BringToFront()
         add_sip_log("Chamada rejeitada", 0)
@@ -625,7 +625,7 @@ Partial Public Class frm_softphone
         End If
     End Sub
 
-    Friend Sub hide_from_popup()
+    Friend Sub hide_frm_popup()
         frm_popup_call.Hide()
     End Sub
 
