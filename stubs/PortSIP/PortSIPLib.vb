@@ -1,5 +1,5 @@
 ' Stand-in for the PortSIP VoIP SDK written for this project (the SDK is not available here):
-' PortSIPLib with the members that frm_softphone calls, written from its callers. Signalling is
+' PortSIPLib with the members that frm_softphone calls. Signalling is
 ' real SIP over UDP (RFC 3261 subset): REGISTER with digest authentication and refresh, calls through
 ' the server (INVITE/CANCEL/ACK/BYE, 3xx follow-up, 401/407 retry), hold by re-INVITE, REFER/NOTIFY,
 ' do-not-disturb and call forwarding. Callbacks come from a thread of the stand-in, never from the

@@ -1,5 +1,5 @@
 ' Stand-in for the PortSIP VoIP SDK (not available here): the callback interface that the SDK
-' calls and frm_softphone implements. Written from the Implements clauses of frm_softphone.
+' calls and frm_softphone implements.
 Namespace PortSIP
 
     Public Interface SIPCallbackEvents

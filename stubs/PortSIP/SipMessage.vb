@@ -386,7 +386,7 @@ Namespace PortSIP
             End Using
         End Function
 
-        ''' <summary>The parameters of a "Digest a=b, c="d"" header value (keys in lower case).</summary>
+        ''' <summary>The parameters of a "Digest a=b, c="d"" header value (keys matched ignoring case).</summary>
         Public Shared Function AuthParams(value As String) As Dictionary(Of String, String)
             Dim result As New Dictionary(Of String, String)(StringComparer.OrdinalIgnoreCase)
             If value Is Nothing Then Return result

@@ -35,7 +35,7 @@ static uint32_t get_caps(intptr_t device, unsigned char *caps, uint32_t size)
         if (wide) caps[8 + 2 * i] = (unsigned char)device_name[i];
         else caps[8 + i] = (unsigned char)device_name[i];
     }
-    caps[(wide ? 72 : 40) + 0] = 0xFF; /* supported formats */
+    caps[(wide ? 72 : 40)] = 0xFF;     /* supported formats */
     caps[(wide ? 76 : 44)] = 2;        /* channels */
     return MMSYSERR_NOERROR;
 }

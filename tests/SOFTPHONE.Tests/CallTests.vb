@@ -89,7 +89,7 @@ Public Class CallTests
         Assert.That(Settings.call_history_1, Does.StartWith("ATENDIDA#"))
         far.Sdk.hangUp(far.LastCall)
         Assert.That(WaitFor(Function() LineState(1) = "IDLE"), Iz.True)
-        Assert.That(phone.lbl_display.Text, Iz.EqualTo("Chamada finalizada..."))
+        Assert.That(WaitFor(Function() phone.lbl_display.Text = "Chamada finalizada..."), Iz.True)
     End Sub
 
     <Test>

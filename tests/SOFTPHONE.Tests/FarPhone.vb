@@ -79,7 +79,7 @@ Public Class FarPhone
     End Function
 
     Public Function onInviteFailure(callbackIndex As Integer, callbackObject As Integer, sessionId As Integer, reason As String, code As Integer, sipMessage As StringBuilder) As Integer Implements SIPCallbackEvents.onInviteFailure
-        Return Note("onInviteFailure", sessionId, CStr(code))
+        Return Note("onInviteFailure", sessionId, code)
     End Function
 
     Public Function onInviteIncoming(callbackIndex As Integer, callbackObject As Integer, sessionId As Integer, callerDisplayName As String, caller As String, calleeDisplayName As String, callee As String, audioCodecNames As String, videoCodecNames As String, existsAudio As Boolean, existsVideo As Boolean, sipMessage As StringBuilder) As Integer Implements SIPCallbackEvents.onInviteIncoming
@@ -136,7 +136,7 @@ Public Class FarPhone
     End Function
 
     Public Function onRecvDtmfTone(callbackIndex As Integer, callbackObject As Integer, sessionId As Integer, tone As Integer) As Integer Implements SIPCallbackEvents.onRecvDtmfTone
-        Return Note("onRecvDtmfTone", sessionId, CStr(tone))
+        Return Note("onRecvDtmfTone", sessionId, tone)
     End Function
 
     Public Function onRecvInfo(callbackIndex As Integer, callbackObject As Integer, infoMessage As StringBuilder) As Integer Implements SIPCallbackEvents.onRecvInfo
@@ -168,7 +168,7 @@ Public Class FarPhone
     End Function
 
     Public Function onRegisterFailure(callbackIndex As Integer, callbackObject As Integer, statusText As String, statusCode As Integer, sipMessage As StringBuilder) As Integer Implements SIPCallbackEvents.onRegisterFailure
-        Return Note("onRegisterFailure", 0, CStr(statusCode))
+        Return Note("onRegisterFailure", 0, statusCode)
     End Function
 
     Public Function onRegisterSuccess(callbackIndex As Integer, callbackObject As Integer, statusText As String, statusCode As Integer, sipMessage As StringBuilder) As Integer Implements SIPCallbackEvents.onRegisterSuccess
