@@ -858,8 +858,7 @@ Partial Public Class frm_softphone
             ' The flag is set before the join loop runs.
             CALL_CONFERENCE = True
 
-            ' Only sessions 1 to 5 are visited. Index 0 is never joined.
-            For i As Integer = 1 To 5
+            For i As Integer = LINE_BASE To MAX_LINES
                 If _CallSessions(i).getSessionState() Then
 
                     Call joinConference(i)
@@ -886,7 +885,7 @@ Partial Public Class frm_softphone
     ''' </summary>
     Public Sub finaliza_conferencia()
 
-        For index As Integer = 1 To 5
+        For index As Integer = LINE_BASE To MAX_LINES
             If _CallSessions(index).getSessionState() Then
                 If _CallSessions(index).getHoldState() = False Then
                     Dim ret As Integer
@@ -920,7 +919,7 @@ Partial Public Class frm_softphone
     ''' line is left as it is.
     ''' </summary>
     Public Sub select_ative_channel()
-        For index As Integer = 1 To 5
+        For index As Integer = LINE_BASE To MAX_LINES
             If _CallSessions(index).getSessionState() Then
                 If _CallSessions(index).getHoldState() Then
                     ' Session index n corresponds to line argument n - 1 in

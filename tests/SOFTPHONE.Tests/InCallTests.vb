@@ -180,11 +180,17 @@ Public Class InCallTests
 
     <Test>
     Public Sub ConferenceOfTwoLinesEndsWhenOneHangsUp()
-        AnsweredCall()
+        ' The first call is placed from line 6, the last one, and the second comes in on line 1.
+        ClickOn(phone.img_linha_6)
+        phone.lbl_display.Text = "1002"
+        ClickOn(phone.img_chamar)
+        Assert.That(far.WaitEvent("onInviteIncoming"), Iz.True)
+        far.Sdk.answerCall(far.LastSession, False)
+        Assert.That(WaitFor(Function() LineState(6) = "UP"), Iz.True)
         Dim t = ThirdPhone()
         t.Dial("1001")
-        Assert.That(WaitFor(Function() LineState(2) = "INCOMMING" AndAlso phone._CallSessions(2).wn_get_session()(1) <> ""), Iz.True)
-        ClickOn(phone.img_linha_2)
+        Assert.That(WaitFor(Function() LineState(1) = "INCOMMING" AndAlso phone._CallSessions(1).wn_get_session()(1) <> ""), Iz.True)
+        ClickOn(phone.img_linha_1)
         Assert.That(t.WaitEvent("onInviteConnected"), Iz.True)
         Assert.That(far.WaitEvent("onRemoteHold"), Iz.True)
         Assert.That(WaitFor(Function() phone.img_call_conference.Visible), Iz.True)
@@ -192,14 +198,15 @@ Public Class InCallTests
         ClickOn(phone.img_call_conference)
         Assert.That(far.WaitEvent("onRemoteUnHold"), Iz.True)
         Dim members = CType(Field(phone._sdkLib, "_conferenceMembers"), List(Of Integer))
-        Assert.That(members, Iz.EquivalentTo({phone._CallSessions(1).getSessionId(), phone._CallSessions(2).getSessionId()}))
+        Assert.That(members, Iz.EquivalentTo({phone._CallSessions(1).getSessionId(), phone._CallSessions(6).getSessionId()}))
         Assert.That(phone.img_call_conference.Image, Iz.SameAs(phone.img_lib_callconference_on.Image))
 
         t.Sdk.hangUp(t.LastCall)
         Assert.That(WaitFor(Function() Not CBool(Field(phone, "CALL_CONFERENCE"))), Iz.True)
         Assert.That(Field(phone._sdkLib, "_conference"), Iz.False)
         Assert.That(phone.img_call_conference.Image, Iz.SameAs(phone.img_lib_callconference_off.Image))
-        Assert.That(phone._CallSessions(1).getSessionState(), Iz.True)
+        Assert.That(WaitFor(Function() phone._CurrentlyLine = 6), Iz.True)
+        Assert.That(phone._CallSessions(6).getSessionState(), Iz.True)
     End Sub
 
     <Test>
